@@ -221,8 +221,8 @@ Public Class App
         Dim textoNormalizado As String = texto.Normalize(System.Text.NormalizationForm.FormD)
         Dim sb As StringBuilder = New StringBuilder()
         For Each c As Char In textoNormalizado
-            Dim categoria = Globalization.CharUnicodeInfo.GetUnicodeCategory(c)
-            If (categoria <> Globalization.UnicodeCategory.NonSpacingMark) Then
+            Dim categoria = System.Globalization.CharUnicodeInfo.GetUnicodeCategory(c)
+            If (categoria <> System.Globalization.UnicodeCategory.NonSpacingMark) Then
                 sb.Append(c)
             End If
         Next

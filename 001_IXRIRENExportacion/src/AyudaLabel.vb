@@ -29,7 +29,7 @@ Public Class AyudaLabel
 }
 
         ' The font size is 40% of Height. For example, a 30-pixel label draws a 12-point "?".
-        Using fnt As New Font("Segoe UI", Me.Height * 0.4, FontStyle.Bold)
+        Using fnt As New Font("Segoe UI", Me.Height * 0.4F, FontStyle.Bold)
             g.DrawString("?", fnt, Brushes.Black, r, sf)
         End Using
     End Sub

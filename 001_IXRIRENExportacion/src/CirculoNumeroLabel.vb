@@ -38,7 +38,7 @@ Public Class CirculoNumeroLabel
 }
 
         ' The font is 40% of Height, so a 25-pixel label draws a 10-point number.
-        Using fnt As New Font("Segoe UI", Me.Height * 0.4, FontStyle.Bold)
+        Using fnt As New Font("Segoe UI", Me.Height * 0.4F, FontStyle.Bold)
             g.DrawString(_numero.ToString(), fnt, Brushes.White, r, sf)
         End Using
     End Sub

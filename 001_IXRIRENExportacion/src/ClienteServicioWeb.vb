@@ -299,7 +299,7 @@ Public Class ClienteServicioWeb
 
             ' The invariant culture reads "12.5" the same way under any Windows locale.
             ' NumberStyles.Number also accepts "1,234.50" as 1234.5.
-            If Double.TryParse(str, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, result) Then
+            If Double.TryParse(str, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, result) Then
                 Return result
             Else
                 ' A failed or non-numeric response also yields 0.0, so a price of zero cannot be
