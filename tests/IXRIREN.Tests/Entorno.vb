@@ -112,6 +112,7 @@ Friend Module Entorno
                                    Next
                                End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
+        hilo.IsBackground = True
         hilo.Start()
         If Not hilo.Join(TimeSpan.FromMinutes(5)) Then Throw New TimeoutException("El formulario no terminó.")
         If fallo IsNot Nothing Then Throw New Exception(fallo.Message, fallo)
