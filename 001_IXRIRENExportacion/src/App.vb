@@ -730,7 +730,9 @@ Public Class App
 
         ' Price
         Dim client As New ClienteServicioWeb()
-        drMigration.Price = Await client.GET_Traspasos_Price_Async(usuario.Code)
+        ' The dialog above installs the Windows Forms context on the thread that Main blocks on, so
+        ' the price is fetched off that thread.
+        drMigration.Price = Await Task.Run(Function() client.GET_Traspasos_Price_Async(usuario.Code)).ConfigureAwait(False)
 
         drMigration.Name = usuario.Name
         drMigration.Email = usuario.Email
