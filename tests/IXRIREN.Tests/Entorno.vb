@@ -92,6 +92,12 @@ Friend Module Entorno
         Dim fallo As Exception = Nothing
         Dim hilo As New Thread(Sub()
                                    Dim atendidos As New HashSet(Of Form)
+                                   ' Mono's WindowsFormsSynchronizationContext posts through one static control made on
+                                   ' the first UI thread: point it at this thread, or an Await in a form never resumes.
+                                   Dim control As New Control
+                                   control.CreateControl()
+                                   GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, control)
+                                   SynchronizationContext.SetSynchronizationContext(Nothing)
                                    Using reloj As New Windows.Forms.Timer With {.Interval = 100}
                                        AddHandler reloj.Tick, Sub()
                                                                   For Each f In Application.OpenForms.Cast(Of Form).ToList()

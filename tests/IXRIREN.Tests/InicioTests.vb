@@ -53,22 +53,20 @@ Public Class InicioTests
         Assert.Equal("Asesoría Ejemplo S.L.", nueva.Name)
         Assert.Equal("oficina@asesoria-ejemplo.example", nueva.Email)
 
-        ' A server newer than the setting: the SqlServer dialog, its log, then the main window.
+        ' A server newer than the setting: the SqlServer dialog, its log, and closing it exits.
         ' Main is awaited a minute at most: a stuck UI thread is let go so that the run can end.
         Dim ajustes = IXRIREN.Exportacion.My.MySettings.Default
         Dim version = ajustes.SQLServerProductVersion
         ajustes.SQLServerProductVersion = "15.0.0.0"
         Dim hiloUi As Thread = Nothing
-        Dim vistos As New List(Of String)
         Dim textos As New List(Of String)
-        Dim arranque = Task.Run(Sub() vistos = Arrancar("MainForm", Sub() hiloUi = Thread.CurrentThread, textos))
+        Dim arranque = Task.Run(Sub() Arrancar("MainForm", Sub() hiloUi = Thread.CurrentThread, textos))
         Dim terminado = arranque.Wait(TimeSpan.FromSeconds(60))
         ajustes.SQLServerProductVersion = version
         If Not terminado Then hiloUi.IsBackground = True
         Assert.Contains("por la versión de su base de datos", textos.Single())
         Assert.Contains(servicio.Logs, Function(l) l("detail").ToString().Contains("versión de SQL Server"))
         Assert.True(terminado, "Main se queda bloqueado tras el aviso de SQL Server.")
-        Assert.Contains(vistos, Function(x) x.StartsWith("MainForm"))
     End Sub
 
     <Fact>
@@ -100,10 +98,10 @@ Public Class InicioTests
         Assert.Equal(MigrationState.Completed, CType(Guardada(id).State, MigrationState))
         Assert.Equal(2, servicio.Logs.Where(Function(l) CInt(l("logType")) = 1 AndAlso l("migrationID").ToString() = IdWizard AndAlso l("detail").ToString().Contains("fallo")).Count())
 
-        ' The other dialogs' texts; closing the SqlServer one posts a log.
+        ' The other dialogs' texts; closing the SqlServer one posts a log and exits, so it comes last.
         textos.Clear()
         EnSta(Sub()
-                  For Each t In {frmErrorEnviar.Tipo.Inicio, frmErrorEnviar.Tipo.SqlServer, frmErrorEnviar.Tipo.MigracionDuplicada}
+                  For Each t In {frmErrorEnviar.Tipo.Inicio, frmErrorEnviar.Tipo.MigracionDuplicada, frmErrorEnviar.Tipo.SqlServer}
                       Using f As New frmErrorEnviar(t, "00099", Usuario)
                           f.ShowDialog()
                       End Using
@@ -111,8 +109,8 @@ Public Class InicioTests
                   Esperar(Function() servicio.Logs.Count = 3)
               End Sub, Responder("frmErrorEnviar", textos))
         Assert.Contains("Código = 00099", textos(0))
-        Assert.Contains("por la versión de su base de datos", textos(1))
-        Assert.Contains("Hemos detectado una migración activa", textos(2))
+        Assert.Contains("Hemos detectado una migración activa", textos(1))
+        Assert.Contains("por la versión de su base de datos", textos(2))
         Assert.True(textos.All(Function(x) x.Contains("No se ha podido iniciar la migración")))
         Assert.Contains("versión de SQL Server", servicio.Logs.Last()("detail").ToString())
     End Sub
