@@ -302,9 +302,9 @@ Public Class frmGesClubConsultas
     End Sub
 
     Private Sub TimerProgreso_Tick(sender As Object, e As EventArgs) Handles TimerProgreso.Tick
-        ' The timer is started again before any wait dialog below is shown modally. Later ticks
-        ' then run inside that dialog's message loop and can change its message or close it.
-        ' Starting it after the checks would stop all polling until the dialog closed.
+        ' The timer is started again and any wait dialog below is shown modally once this handler
+        ' has returned (Mono fires no tick while one runs). Later ticks then run inside that
+        ' dialog's message loop and can change its message or close it.
         TimerProgreso.Stop()
         SetProgreso(app.GetStatus(drTraspaso))
         TimerProgreso.Start()
@@ -332,7 +332,7 @@ Public Class frmGesClubConsultas
                         AddHandler waitForm.FormClosed, Sub()
                                                             waitForm = Nothing
                                                         End Sub
-                        waitForm.ShowDialog(Me)
+                        BeginInvoke(New MethodInvoker(Sub() waitForm.ShowDialog(Me)))
                     Else
                         waitForm.Message = "Iniciando la exportación..."
                     End If
@@ -343,7 +343,7 @@ Public Class frmGesClubConsultas
                         AddHandler waitForm.FormClosed, Sub()
                                                             waitForm = Nothing
                                                         End Sub
-                        waitForm.ShowDialog(Me)
+                        BeginInvoke(New MethodInvoker(Sub() waitForm.ShowDialog(Me)))
                     Else
                         waitForm.Message = "Iniciando la importación..."
                     End If

@@ -35,6 +35,9 @@ Public Class VentanaPrincipalTests
         Dim servicio = IniciarServicio(False)
         Dim app As New App
         Dim dr = app.NuevoTraspasoAsync().Result
+        ' The wait dialog's messages, in the order they were shown.
+        Dim textos As New Collections.Concurrent.ConcurrentQueue(Of String)
+        Dim esperados = {"Iniciando la exportación...", "Iniciando la importación..."}
         Dim vistos = EnSta(Sub()
             Dim f As New MainForm(dr, False, app)
             f.Show()
@@ -59,8 +62,30 @@ Public Class VentanaPrincipalTests
             ' The timer follows the uploads: the documents row (5 images) and 00012 (10 databases).
             Esperar(Function() filas().All(Function(x) x("TOTAL") > 0 AndAlso x("PARCIAL_UPLOAD") = x("TOTAL")), 180)
             Assert.Equal({5, 10}, filas().Select(Function(x) CInt(x("TOTAL"))))
-        End Sub, Aceptar("MessageBox"))
+            ' The service's later steps on the queue: databases restored, then fiscal years and
+            ' payrolls exported, then companies imported; the timer's ticks update the wait dialog.
+            Dim subida = Guardada(servicio.Migraciones.Migrations.Single().ID)
+            Dim empresas = subida.GetCompaniesRows()
+            Dim etapas = {
+                subida.GetDatabasesCDARows().Select(Function(x) ("DatabasesCDA", x.ID, 4)),
+                empresas.SelectMany(Function(x) x.GetFiscalYearsRows()).Select(Function(x) ("FiscalYears", x.ID, 5)).Concat(empresas.SelectMany(Function(x) x.GetPayrollsRows()).Select(Function(x) ("Payrolls", x.ID, 4))),
+                empresas.Select(Function(x) ("Companies", x.ID, 3))}
+            Dim envios = Task.Run(Sub()
+                For i = 0 To 2
+                    For Each fila In etapas(i)
+                        Enviar(subida.ID, fila.Item1, fila.Item2, fila.Item3)
+                    Next
+                    If i < 2 AndAlso Not Threading.SpinWait.SpinUntil(Function() textos.Contains(esperados(i)), 60000) Then Throw New TimeoutException(esperados(i))
+                Next
+            End Sub)
+            Esperar(Function() envios.IsCompleted AndAlso Not Application.OpenForms.OfType(Of WaitForm).Any(), 120)
+            envios.Wait()
+        End Sub, Function(f)
+                     If TypeOf f Is WaitForm AndAlso textos.LastOrDefault() <> CType(f, WaitForm).Message Then textos.Enqueue(CType(f, WaitForm).Message)
+                     Return Aceptar("MessageBox")(f)
+                 End Function)
         Assert.Single(vistos, Function(x) x.Contains("MessageBox"))
+        Assert.Equal(esperados, textos)
         Dim m = Guardada(servicio.Migraciones.Migrations.Single().ID)
         Assert.Equal(MigrationState.Uploading, CType(m.State, MigrationState))
         Assert.Equal({"00012"}, m.GetCompaniesRows().Select(Function(x) x.Code))
