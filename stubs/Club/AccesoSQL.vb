@@ -39,9 +39,7 @@ Namespace Intersoft.Biblioteca.AccesoDatos
             {"SELECT ROW_NUMBER() OVER (ORDER BY db.name) AS Id, db.name AS DbName, SUBSTRING(db.name,{n},{n}) AS Codigo, SUBSTRING(db.name,{n},{n}) AS Ejercicio " &
              "FROM sys.databases db JOIN Empresas.dbo.EmpresasGeneral e ON e.Codigo COLLATE Modern_Spanish_CI_AS = SUBSTRING(db.name,{n},{n}) COLLATE Modern_Spanish_CI_AS " &
              "LEFT JOIN Empresas.dbo.MiTablaControl mc ON mc.DbName COLLATE Modern_Spanish_CI_AS = db.name COLLATE Modern_Spanish_CI_AS " &
-             "WHERE db.name LIKE {s} AND (e.Contabilidad = {n} AND e.Autonomos = {n}) AND db.state_desc = {s} AND mc.DbName IS NOT NULL", AddressOf Revisables},
-            {"SELECT SUBSTRING(physical_name,{n},CHARINDEX({s},LOWER(physical_name))-{n}) AS RutaSql FROM master.sys.master_files " &
-             "WHERE database_id = {n} AND file_id = {n}", AddressOf Ruta}
+             "WHERE db.name LIKE {s} AND (e.Contabilidad = {n} AND e.Autonomos = {n}) AND db.state_desc = {s} AND mc.DbName IS NOT NULL", AddressOf Revisables}
         }
 
         Public Sub New(servidor As String, usuario As String, password As String)
@@ -271,19 +269,6 @@ Namespace Intersoft.Biblioteca.AccesoDatos
                         dt.Rows.Add(id, n, Subcadena(n, a(0), a(1)), Subcadena(n, a(2), a(3)))
                     Next
                 Next
-            Next
-            Return dt
-        End Function
-
-        ' master_files: file_id 1 of each database is the data file whose path the data file gives as physical_name.
-        Private Shared Function Ruta(a() As String, e As JObject) As DataTable
-            Dim dt = Tabla("RutaSql", GetType(String))
-            For Each d In Filas(e, "sys.databases")
-                Dim fisico = CType(d, JObject).GetValue("physical_name", CI)?.Value(Of String)()
-                If fisico Is Nothing OrElse Columna(d, "database_id").Value(Of Integer)() <> CInt(a(3)) OrElse CInt(a(4)) <> 1 Then Continue For
-                Dim largo = fisico.IndexOf(a(1), CI) + 1 - CInt(a(2))
-                If largo < 0 Then Throw New InvalidOperationException("Invalid length parameter passed to the LEFT or SUBSTRING function.")
-                dt.Rows.Add(Subcadena(fisico, a(0), largo))
             Next
             Return dt
         End Function

@@ -5,16 +5,13 @@ Imports System.Runtime.CompilerServices
 Namespace DevExpress.Utils
 
     Public Enum DefaultBoolean
-        [True] = 0
         [False] = 1
         [Default] = 2
     End Enum
 
     Public Enum HorzAlignment
-        [Default] = 0
         Near = 1
         Center = 2
-        Far = 3
     End Enum
 
     Public Class AppearanceOptions

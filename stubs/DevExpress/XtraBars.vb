@@ -18,44 +18,28 @@ Namespace DevExpress.XtraBars
 
     Public Enum BarItemLinkAlignment
         [Default]
-        Left
         Right
     End Enum
 
     Public Enum BarItemPaintStyle
-        Standard
-        Caption
-        CaptionInMenu
         CaptionGlyph
     End Enum
 
     Public Enum BarButtonStyle
-        [Default]
-        Check
         DropDown
-        CheckDropDown
     End Enum
 
     ''' <summary>Same numbers as DockStyle.</summary>
     Public Enum BarDockStyle
-        None = 0
         Top = 1
-        Bottom = 2
-        Left = 3
-        Right = 4
-        Standalone = 6
     End Enum
 
     <Flags>
     Public Enum BarLinkUserDefines
-        None = 0
-        Caption = 1
         Width = 2
     End Enum
 
     Public Enum MenuDrawMode
-        [Default]
-        SmallImagesText
         LargeImagesText
     End Enum
 
@@ -363,29 +347,20 @@ Namespace DevExpress.XtraBars.Ribbon
 
     <Flags>
     Public Enum RibbonItemStyles
-        [Default] = 0
         Large = 1
-        SmallWithText = 2
-        SmallWithoutText = 4
     End Enum
 
     Public Enum RibbonControlStyle
-        [Default]
         Office2007
         Office2010
     End Enum
 
     Public Enum RibbonPageGroupItemsLayout
-        [Default]
         OneRow
-        TwoRows
-        ThreeRows
     End Enum
 
     Public Enum RibbonPageGroupState
-        Auto
         Expanded
-        Collapsed
     End Enum
 
     Public Class RibbonForm

@@ -17,7 +17,6 @@ Namespace DevExpress.XtraEditors
 
     Public Enum RadioGroupItemsLayout
         [Default]
-        Column
         Flow
     End Enum
 
@@ -101,7 +100,6 @@ Namespace DevExpress.XtraEditors
             Dim f = TextFormatFlags.NoPrefix
             If _mode = LabelAutoSizeMode.None OrElse _mode = LabelAutoSizeMode.Vertical Then f = f Or TextFormatFlags.WordBreak
             If Appearance.TextOptions.HAlignment = HorzAlignment.Center Then f = f Or TextFormatFlags.HorizontalCenter
-            If Appearance.TextOptions.HAlignment = HorzAlignment.Far Then f = f Or TextFormatFlags.Right
             Return f
         End Function
 
@@ -399,9 +397,7 @@ End Namespace
 Namespace DevExpress.XtraEditors.Controls
 
     Public Enum BorderStyles
-        [Default]
         NoBorder
-        Simple
     End Enum
 
     Public Enum ButtonPredefines
@@ -409,7 +405,6 @@ Namespace DevExpress.XtraEditors.Controls
     End Enum
 
     Public Enum ProgressViewStyle
-        Broken
         Solid
     End Enum
 

@@ -80,8 +80,6 @@ Namespace DevExpress.XtraGrid
                 Select Case gc.AppearanceCell.TextOptions.HAlignment
                     Case HorzAlignment.Center
                         col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                    Case HorzAlignment.Far
-                        col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 End Select
                 Columns.Add(col)
             Next

@@ -5,23 +5,14 @@ Imports System.IO
 Namespace DevExpress.XtraPdfViewer
 
     Public Enum PdfZoomMode
-        Custom
-        ActualSize
-        PageLevel
         FitToWidth
-        FitToVisible
     End Enum
 
     Public Enum PdfNavigationPaneVisibility
-        [Default]
-        Hidden
         Visible
-        Collapsed
     End Enum
 
     Public Enum PdfNavigationPanePageVisibility
-        [Default]
-        Bookmarks
         Thumbnails
     End Enum
 

@@ -6,8 +6,6 @@ Namespace DevExpress.XtraTab
 
     Public Enum ClosePageButtonShowMode
         [Default]
-        InActiveTabPageHeader
-        InAllTabPageHeaders
         InTabControlHeader
     End Enum
 
