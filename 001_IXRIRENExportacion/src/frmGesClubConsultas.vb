@@ -304,7 +304,8 @@ Public Class frmGesClubConsultas
     Private Sub TimerProgreso_Tick(sender As Object, e As EventArgs) Handles TimerProgreso.Tick
         ' The timer is started again and any wait dialog below is shown modally once this handler
         ' has returned (Mono fires no tick while one runs). Later ticks then run inside that
-        ' dialog's message loop and can change its message or close it.
+        ' dialog's message loop and can change its message or close it (under Mono, Close already
+        ' raises FormClosed, which clears the field).
         TimerProgreso.Stop()
         SetProgreso(app.GetStatus(drTraspaso))
         TimerProgreso.Start()
@@ -350,7 +351,7 @@ Public Class frmGesClubConsultas
                 Else
                     If Not waitForm Is Nothing Then
                         waitForm.Close()
-                        waitForm.Dispose()
+                        waitForm?.Dispose()
                         waitForm = Nothing
                     End If
                 End If

@@ -80,6 +80,11 @@ Public Class VentanaPrincipalTests
             End Sub)
             Esperar(Function() envios.IsCompleted AndAlso Not Application.OpenForms.OfType(Of WaitForm).Any(), 120)
             envios.Wait()
+            ' The window goes on: later ticks show a database sent back to RestoreCDA.
+            Dim fila00012 = filas().Single(Function(x) x("CODIGO").ToString() = "00012")
+            Dim restauradas = CInt(fila00012("PARCIAL_RESTORE"))
+            Enviar(subida.ID, "DatabasesCDA", subida.GetDatabasesCDARows().First(Function(x) x.Name.Contains("00012")).ID, 3)
+            Esperar(Function() fila00012("PARCIAL_RESTORE") = restauradas - 1)
         End Sub, Function(f)
                      If TypeOf f Is WaitForm AndAlso textos.LastOrDefault() <> CType(f, WaitForm).Message Then textos.Enqueue(CType(f, WaitForm).Message)
                      Return Aceptar("MessageBox")(f)
