@@ -30,6 +30,8 @@ Namespace ServicioWeb
         Public ReadOnly Property Precios As New Dictionary(Of String, Double)
         ''' <summary>The base address, e.g. http://127.0.0.1:5080/api/v1/.</summary>
         Public ReadOnly Property Prefijo As String
+        ''' <summary>The file the prices and migrations are written back to, in the seed's format, after each change; none when Nothing.</summary>
+        Public Property Archivo As String
 
         Private ReadOnly _listener As New HttpListener
         Private ReadOnly _apiKey, _blob, _cola As String
@@ -124,6 +126,7 @@ Namespace ServicioWeb
                         Return ""
                     End If
                     filas(0)("State") = CInt(Leer(req)("state"))
+                    Guardar()
                     Return ""
                 Case ruta = "POST Log"
                     Dim entrada = Leer(req)
@@ -175,8 +178,14 @@ Namespace ServicioWeb
             End If
             m.ID = nuevoId
             Migraciones.Merge(ds)
+            Guardar()
             Return New JObject From {{"id", nuevoId.ToString()}}.ToString(Formatting.None)
         End Function
+
+        Private Sub Guardar()
+            If Archivo Is Nothing Then Return
+            File.WriteAllText(Archivo, New JObject From {{"prices", JObject.FromObject(Precios)}, {"migrations", AJson(Migraciones.Migrations)}}.ToString())
+        End Sub
 
         Private Shared Sub Quitar(fila As DataRow)
             For Each rel As DataRelation In fila.Table.ChildRelations
