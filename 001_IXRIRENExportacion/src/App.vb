@@ -293,8 +293,8 @@ Public Class App
         Public Event IniciandoTraspaso As EventHandler(Of IniciandoTraspasoEventArgs)
         ''' <summary>
         ''' Sets a stopped or paused migration back to Uploading, raises IniciandoTraspaso with the
-        ''' current progress and replaces _cts. With backgroundProcess it also starts the database,
-        ''' image and queue loops without awaiting them. Without it, only the event is raised.
+        ''' current progress. With backgroundProcess it also cancels and replaces _cts and starts the
+        ''' database, image and queue loops without awaiting them. Without it, only the event is raised.
         ''' Exceptions are swallowed.
         ''' </summary>
         Public Sub ContinuarProceso(drTraspaso As IXRIREN.Common.MigrationDataSet.MigrationsRow, backgroundProcess As Boolean)
@@ -317,11 +317,11 @@ Public Class App
                 args.Progreso = GetStatus(drTraspaso)
                 RaiseEvent IniciandoTraspaso(drTraspaso, args)
 
-                ' A new source is created on every call. The previous one is neither cancelled nor
-                ' disposed here.
-                _cts = New CancellationTokenSource()
-
                 If backgroundProcess Then
+                    ' The source of the loops started by an earlier call is cancelled, so its queue
+                    ' receiver stops and only one polls the queue.
+                    _cts?.Cancel()
+                    _cts = New CancellationTokenSource()
                     Task.Run(Sub() SubirBasesDatosAsync(drTraspaso, _cts))
                     Task.Run(Sub() SubirImagenesAsync(drTraspaso, _cts))
                     Task.Run(Sub() RecibirMensajesAsync(drTraspaso, _cts))
@@ -522,7 +522,12 @@ Public Class App
                                                          ' accepts it. A refusal throws, so the error is
                                                          ' recorded and the next pass retries the database.
                                                          If (state) Then
-                                                             drDatabase.State = Convert.ToInt32(IXRIREN.Common.DatabaseState.Uploading)
+                                                             ' The DataSet is shared with the other
+                                                             ' upload tasks and the queue receiver,
+                                                             ' so writes to it take its lock.
+                                                             SyncLock dsMigration
+                                                                 drDatabase.State = Convert.ToInt32(IXRIREN.Common.DatabaseState.Uploading)
+                                                             End SyncLock
                                                          Else
                                                              Throw New System.Exception($"Error uploading database {drDatabase.ID}")
                                                          End If
@@ -532,6 +537,7 @@ Public Class App
 
                                                  ' Eliminar los archivos temporales
                                                  If (backupFile.Exists) Then backupFile.Delete()
+                                                 If (zipFile.Exists) Then zipFile.Delete()
 
                                                  WriteLine($"Subir base datos {drDatabase.ID.ToString()}")
 
@@ -539,12 +545,16 @@ Public Class App
                                                  ' A later success clears an earlier error. Only
                                                  ' databases that still fail after the last pass are
                                                  ' blocked below.
-                                                 If _MsgError.ContainsKey(drDatabase.ID) Then _MsgError.Remove(drDatabase.ID)
+                                                 SyncLock _MsgError
+                                                     If _MsgError.ContainsKey(drDatabase.ID) Then _MsgError.Remove(drDatabase.ID)
+                                                 End SyncLock
                                              Catch ex As Exception
                                                  WriteLine($" Subir base datos {drDatabase.ID.ToString()} Error {ex.Message}")
 
                                                  Dim msgError = $"Error al subir la base de datos: {ex.Message}"
-                                                 If Not _MsgError.ContainsKey(drDatabase.ID) Then _MsgError.Add(drDatabase.ID, msgError) Else _MsgError(drDatabase.ID) = msgError
+                                                 SyncLock _MsgError
+                                                     If Not _MsgError.ContainsKey(drDatabase.ID) Then _MsgError.Add(drDatabase.ID, msgError) Else _MsgError(drDatabase.ID) = msgError
+                                                 End SyncLock
                                              Finally
                                                  semaphore.Release()
                                              End Try
@@ -636,7 +646,9 @@ Public Class App
                                                          ' Actualizamos el estado si todo ha ido bien
                                                          Dim state As Boolean = Await client.PUT_Image_Async(drImage.ID, IXRIREN.Common.ImageState.Uploading)
                                                          If (state) Then
-                                                             drImage.State = Convert.ToInt32(IXRIREN.Common.ImageState.Uploading)
+                                                             SyncLock dsMigration
+                                                                 drImage.State = Convert.ToInt32(IXRIREN.Common.ImageState.Uploading)
+                                                             End SyncLock
                                                          Else
                                                              Throw New System.Exception($"Error uploading image {drImage.ID}")
                                                          End If
@@ -852,8 +864,10 @@ Public Class App
     End Function
 
     ''' <summary>
-    ''' Polls the queue endlessly, up to 32 messages per receive, and sleeps 2 s when the queue is
-    ''' empty. Messages are handled one at a time because each Task.Run is awaited before the next.
+    ''' Polls the queue, up to 32 messages per receive, and sleeps 2 s when the queue is empty or a
+    ''' receive fails, until cts is cancelled: by a later ContinuarProceso or once the migration
+    ''' completes. Messages are handled one at a time because each Task.Run is awaited before the
+    ''' next; one that fails is logged and the next ones are still handled.
     ''' </summary>
     Public Async Sub RecibirMensajesAsync(drTraspaso As IXRIREN.Common.MigrationDataSet.MigrationsRow, cts As CancellationTokenSource)
 
@@ -874,7 +888,14 @@ Public Class App
         Do
 
             ' Recibir hasta 32 mensajes a la vez
-            Dim response = Await _Queue.ReceiveMessagesAsync(maxMessages:=32)
+            Dim response As Response(Of QueueMessage())
+            Try
+                response = Await _Queue.ReceiveMessagesAsync(maxMessages:=32)
+            Catch ex As Exception
+                WriteLine($" Receptor Error {ex.Message}")
+                Threading.Thread.Sleep(delay)
+                Continue Do
+            End Try
 
             ' Si no hay mensajes, espera antes de intentar obtenerlos nuevamente
             If response.Value.Count() = 0 Then
@@ -885,40 +906,47 @@ Public Class App
             ' Procesar cada mensaje
             Dim tasks As New List(Of Task)
             For Each msg As QueueMessage In response.Value
-                Await Task.Run(Async Function()
-                                   System.Console.WriteLine(msg.Body.ToString)
+                Try
+                    Await Task.Run(Async Function()
+                                       System.Console.WriteLine(msg.Body.ToString)
 
-                                   Dim ms As String = msg.Body.ToString()
-                                   ' The body is Base64 text of UTF-8 JSON holding a MessageState.
-                                   ' A message is deleted only after UpdateState and the
-                                   ' completion check succeed. If processing fails first, the
-                                   ' message stays in the queue and becomes visible again after
-                                   ' its visibility timeout.
-                                   Dim sqlMessageQueue As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)).ToString())
-
-
-                                   ' Actualizar el estado de base de datos
-                                   CType(drTraspaso.Table.DataSet, IXRIREN.Common.MigrationDataSet).UpdateState(sqlMessageQueue)
-
-                                   ' Mapeamos el estado del traspaso si ha sido completado
-                                   If (sqlMessageQueue.TableName = New IXRIREN.Common.MigrationDataSet.MigrationsDataTable().TableName) AndAlso sqlMessageQueue.State = IXRIREN.Common.MigrationState.Completed Then
-                                       ' This event is raised from a pool thread. A handler that
-                                       ' touches forms must marshal to the UI thread.
-                                       RaiseEvent TraspasoFinalizado(Me, EventArgs.Empty)
-                                   End If
+                                       Dim ms As String = msg.Body.ToString()
+                                       ' The body is Base64 text of UTF-8 JSON holding a MessageState.
+                                       ' A message is deleted only after UpdateState and the
+                                       ' completion check succeed. If processing fails first, the
+                                       ' message stays in the queue and becomes visible again after
+                                       ' its visibility timeout.
+                                       Dim sqlMessageQueue As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)).ToString())
 
 
-                                   ' Una vez procesado, eliminamos el mensaje                            
-                                   Dim deleteMessage = Await _Queue.DeleteMessageAsync(msg.MessageId, msg.PopReceipt)
+                                       ' Actualizar el estado de base de datos
+                                       SyncLock drTraspaso.Table.DataSet
+                                           CType(drTraspaso.Table.DataSet, IXRIREN.Common.MigrationDataSet).UpdateState(sqlMessageQueue)
+                                       End SyncLock
+
+                                       ' Mapeamos el estado del traspaso si ha sido completado
+                                       If (sqlMessageQueue.TableName = New IXRIREN.Common.MigrationDataSet.MigrationsDataTable().TableName) AndAlso sqlMessageQueue.State = IXRIREN.Common.MigrationState.Completed Then
+                                           ' This event is raised from a pool thread. A handler that
+                                           ' touches forms must marshal to the UI thread.
+                                           RaiseEvent TraspasoFinalizado(Me, EventArgs.Empty)
+                                           cts.Cancel()
+                                       End If
 
 
-                               End Function)
+                                       ' Una vez procesado, eliminamos el mensaje                            
+                                       Dim deleteMessage = Await _Queue.DeleteMessageAsync(msg.MessageId, msg.PopReceipt)
+
+
+                                   End Function)
+                Catch ex As Exception
+                    WriteLine($" Mensaje {msg.MessageId} Error {ex.Message}")
+                End Try
             Next
 
             ' Espera a que todas las tareas de procesamiento de mensajes se completen
             Await Task.WhenAll(tasks)
 
-        Loop
+        Loop Until cts.IsCancellationRequested
     End Sub
 
     ''' <summary>
@@ -1077,7 +1105,7 @@ Public Class App
 
                 sql.Length = 0
                 ' Selects online yearly databases of companies that have neither the accounting
-                ' nor the self-employed flag set and already have a MiTablaControl row. The code
+                ' nor the self-employed flag set and have no MiTablaControl row yet. The code
                 ' is characters 6 to 10 of the name, so Club_00012_… gives 00012.
                 sql.AppendLine("SELECT ")
                 sql.AppendLine("    ROW_NUMBER() OVER (ORDER BY db.name) AS Id,")
@@ -1090,7 +1118,7 @@ Public Class App
                 sql.AppendLine("WHERE db.name LIKE 'Club[_]_____[_]____' ")
                 sql.AppendLine("  AND (e.Contabilidad = 0 AND e.Autonomos = 0) ")
                 sql.AppendLine("  AND db.state_desc = 'ONLINE' ")
-                sql.AppendLine("  AND mc.DbName IS NOT NULL ")
+                sql.AppendLine("  AND mc.DbName IS NULL ")
                 ' Iniciar el proceso de recuperación
                 Try
                     arInfo = gsql.SeleccionarSQL(sql.ToString()).Select()
@@ -1310,7 +1338,7 @@ Public Class App
     ''' Returns the oldest year found among databases named CLUB_ plus five characters, an
     ''' underscore and four characters, raised to a fixed minimum. MIN runs on text, which orders
     ''' four-digit years the same way as numbers. With no matching database, the single row holds
-    ''' NULL.
+    ''' NULL and the minimum is returned.
     ''' </summary>
     Public Function GetMinimoEjercicio() As Integer
 
@@ -1324,7 +1352,7 @@ Public Class App
             sql.AppendLine("  WHERE DB.NAME Like 'CLUB[_]_____[_]____' ")
             Using dt = gsql.SeleccionarSQL(sql.ToString)
                 Dim firstYear = dt.Select()(0)(0)
-                If firstYear < 2017 Then Return 2017
+                If IsDBNull(firstYear) OrElse firstYear < 2017 Then Return 2017
                 Return firstYear
 
             End Using
@@ -1454,8 +1482,8 @@ Public Class App
 
 
             sql.Length = 0
-            ' The WHERE clause is applied before ROW_NUMBER. So rn = 1 is the newest CORRUPTA or
-            ' NO DISPONIBLE snapshot of each database, not the newest snapshot overall. The
+            ' rn = 1 is the newest snapshot of each database, and only a CORRUPTA or NO
+            ' DISPONIBLE one marks its company, so a later OK snapshot clears it. The
             ' company code is cut out of the name. CLUB names use characters 6 to 10. EMPRESA_ and
             ' NOMINAS_ names use characters 9 to 13, because each prefix with its underscore is 8
             ' characters. The database named EMPRESAS maps to 'EMPRESAS', which matches no company
@@ -1470,11 +1498,11 @@ Public Class App
             sql.AppendLine("  	             ELSE ''    ")
             sql.AppendLine("            END AS Codigo   ")
             sql.AppendLine("     FROM MonitoreoBackups.dbo.EstadoBasesDatos    ")
-            sql.AppendLine(" 	WHERE EstadoParaBackup = 'CORRUPTA' OR EstadoParaBackup = 'NO DISPONIBLE'     ")
             sql.AppendLine(" )    ")
             sql.AppendLine(" SELECT CODIGO   ")
             sql.AppendLine(" FROM Ultimo   ")
             sql.AppendLine(" WHERE rn = 1   ")
+            sql.AppendLine(" 	AND (EstadoParaBackup = 'CORRUPTA' OR EstadoParaBackup = 'NO DISPONIBLE')     ")
             sql.AppendLine(" GROUP BY CODIGO   ")
 
             Using dtCorruptas = gsql.SeleccionarSQL(sql.ToString)
@@ -1550,9 +1578,13 @@ Public Class App
     Private Function GetImagenes(companies() As IXRIREN.Common.MigrationDataSet.CompaniesRow) As IEnumerable(Of String)
         Dim retval As New List(Of String)
 
-        DirectorioImagenes.GetFiles("*.000").ForEach(Sub(x)
-                                                         retval.Add(x.FullName.ToUpper)
-                                                     End Sub)
+        ' Without an Imagenes or a Datos folder, that folder adds no images.
+        If DirectorioImagenes IsNot Nothing Then
+            DirectorioImagenes.GetFiles("*.000").ForEach(Sub(x)
+                                                             retval.Add(x.FullName.ToUpper)
+                                                         End Sub)
+        End If
+        If DirectorioDatos Is Nothing Then Return retval
 
         For Each drEmrpesa In companies
             ' A company without a folder under Datos adds no images.

@@ -32,14 +32,15 @@ Public Class CirculoNumeroLabel
         End Using
 
         ' Escribimos el número dentro del círculo
-        Dim sf As New StringFormat With {
+        Using sf As New StringFormat With {
     .Alignment = StringAlignment.Center,
     .LineAlignment = StringAlignment.Center
 }
 
-        ' The font is 40% of Height, so a 25-pixel label draws a 10-point number.
-        Using fnt As New Font("Segoe UI", Me.Height * 0.4F, FontStyle.Bold)
-            g.DrawString(_numero.ToString(), fnt, Brushes.White, r, sf)
+            ' The font is 40% of Height, so a 25-pixel label draws a 10-point number.
+            Using fnt As New Font("Segoe UI", Me.Height * 0.4F, FontStyle.Bold)
+                g.DrawString(_numero.ToString(), fnt, Brushes.White, r, sf)
+            End Using
         End Using
     End Sub
 

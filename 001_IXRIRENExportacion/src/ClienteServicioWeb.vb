@@ -110,8 +110,9 @@ Public Class ClienteServicioWeb
         Dim url As Uri, relativeAction As String, response As HttpResponseMessage
 
         url = Nothing
-        ' messageId and popReceipt are placed into the path exactly as given.
-        relativeAction = $"QueueMessage/{IDTraspaso.ToString}/{messageId}/{popReceipt}"
+        ' messageId and popReceipt are escaped, so a pop receipt's "/", "+" or "=" stays within its
+        ' own path segment.
+        relativeAction = $"QueueMessage/{IDTraspaso.ToString}/{Uri.EscapeDataString(messageId)}/{Uri.EscapeDataString(popReceipt)}"
 
         Using client As HttpClient = GetHttpClient(url, relativeAction)
             Try

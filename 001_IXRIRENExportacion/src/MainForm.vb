@@ -196,14 +196,16 @@ Partial Public Class MainForm
         Return sl
     End Function
 
-    Public Shared Sub IniciarNavedador(ByVal Navegador As WebView2, ByVal NombreAplicacion As String)
+    Public Shared Async Sub IniciarNavedador(ByVal Navegador As WebView2, ByVal NombreAplicacion As String)
         Try
             ' Each application name gets its own WebView2 data folder. For example, "Exportacion"
             ' uses %LOCALAPPDATA%\Club_del_Asesor\Exportacion_Webview2.
             Dim RaizTemporal As String = Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Club_del_Asesor")
             Dim CarpetaTemporales As String = Path.Combine(RaizTemporal, String.Format("{0}_Webview2", NombreAplicacion))
 
-            Dim wvEvn As CoreWebView2Environment = CoreWebView2Environment.CreateAsync(Nothing, CarpetaTemporales, Nothing).Result()
+            ' Awaited, not blocked on, so its completion can come back through the UI thread's
+            ' message loop.
+            Dim wvEvn As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, CarpetaTemporales, Nothing)
 
             ' Not awaited, so the method returns before CoreWebView2 is ready. Errors here are
             ' discarded.
@@ -233,9 +235,10 @@ Partial Public Class MainForm
     Private Sub BarButtonItemSeleccionarServidorSQL_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItemSeleccionarServidorSQL.ItemClick
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim frm As Form = New frmSeleccionServidorSQL()
-            frm.Owner = Me
-            frm.ShowDialog()
+            Using frm As Form = New frmSeleccionServidorSQL()
+                frm.Owner = Me
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             XtraMessageBox.Show(String.Format("Excepción: {0}", ex.Message), "¡Atención!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -246,9 +249,10 @@ Partial Public Class MainForm
     Private Sub BarButtonItemAcercade_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItemAcercade.ItemClick
         Try
             Me.Cursor = Cursors.WaitCursor
-            Dim frm As Form = New frmAcercade()
-            frm.Owner = Me
-            frm.ShowDialog()
+            Using frm As Form = New frmAcercade()
+                frm.Owner = Me
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             XtraMessageBox.Show(String.Format("Excepción: {0}", ex.Message), "¡Atención!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -270,12 +274,13 @@ Partial Public Class MainForm
                     ' minus one. Any extra open dialog or form makes them differ, and the prompt
                     ' is skipped.
                     If Application.OpenForms.Count = Me.XtraTabControlPestañas.TabPages.Count - 1 Then
-                        Dim frm As Form = New frmCierreAplicacion
-                        ' Only OK closes the window. Close still runs MainForm_Closing, which can
-                        ' cancel it.
-                        If frm.ShowDialog() = DialogResult.OK Then
-                            Me.Close()
-                        End If
+                        Using frm As Form = New frmCierreAplicacion
+                            ' Only OK closes the window. Close still runs MainForm_Closing, which can
+                            ' cancel it.
+                            If frm.ShowDialog() = DialogResult.OK Then
+                                Me.Close()
+                            End If
+                        End Using
                     End If
                 End If
             End If
@@ -314,6 +319,7 @@ Partial Public Class MainForm
                 Me._TabsControl.AñadirTab("Empresas", Me.frm)
             End If
         Catch ex As Exception
+            XtraMessageBox.Show(String.Format("Excepción: {0}", ex.Message), "¡Atención!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try

@@ -21,14 +21,20 @@ Public Class P3
                 ' until that background work closes it, so the companies are listed only after the
                 ' repair.
                 AddHandler wf.Shown, Async Sub(sender, e)
-                                         Await Task.Run(Async Sub()
-                                                            Await appIXRIREN.RepairData(drTraspaso)
+                                         Await Task.Run(Async Function()
+                                                            ' A failing repair is passed over, as the
+                                                            ' surrounding Try does, and the dialog still
+                                                            ' closes.
+                                                            Try
+                                                                Await appIXRIREN.RepairData(drTraspaso)
+                                                            Catch ex As Exception
+                                                            End Try
 
                                                             ' Close must run on the dialog's own thread, so it
                                                             ' is marshalled with Invoke from the background
                                                             ' task.
                                                             DirectCast(sender, WaitForm).Invoke(Sub() DirectCast(sender, WaitForm).Close())
-                                                        End Sub)
+                                                        End Function)
                                      End Sub
 
                 wf.ShowDialog()

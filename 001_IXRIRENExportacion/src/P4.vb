@@ -73,8 +73,9 @@ Public Class P4
                     ejercicio = minimo2
                 End If
             Else
-                ' Items hold years as text, and the value is converted to Integer here.
-                ejercicio = ComboBoxEdit1.Properties.Items(ComboBoxEdit1.SelectedIndex)
+                ' The combo's text, a year picked from the list or typed, is converted to Integer
+                ' here.
+                ejercicio = ComboBoxEdit1.Text
             End If
             Return ejercicio
         End Get

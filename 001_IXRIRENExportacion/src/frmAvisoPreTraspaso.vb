@@ -28,7 +28,7 @@ Public Class frmAvisoPreTraspaso
         If ps.TotalDays >= 1 Then
             ' For example, 26 h 10 min shows as "1 días 02 horas 10 minutos"; seconds are dropped.
             txt = String.Format("{0} días {1:D2} horas {2:D2} minutos", ps.Days, ps.Hours, ps.Minutes)
-        ElseIf ps.TotalHours > 1 Then
+        ElseIf ps.TotalHours >= 1 Then
             txt = String.Format("{0} horas y {1} minutos", ps.Hours, ps.Minutes)
         Else
             txt = String.Format("{0} minutos", ps.Minutes)

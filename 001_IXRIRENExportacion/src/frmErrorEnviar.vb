@@ -79,7 +79,7 @@ Public Class frmErrorEnviar
                 sb.Length = 0
                 sb.AppendLine("IXRIREN ERP Despachos - Asistente de migración de datos")
 
-                LabelControl1.Text = sb.ToString()
+                Me.Text = sb.ToString().TrimEnd()
             Case Tipo.ServicioNoDisponible
                 Dim sb As New StringBuilder()
                 sb.Append("<b>No se ha podido iniciar la migración de tu software.</b>")
@@ -98,7 +98,7 @@ Public Class frmErrorEnviar
                 sb.Length = 0
                 sb.AppendLine("IXRIREN ERP Despachos - Asistente de migración de datos")
 
-                LabelControl1.Text = sb.ToString()
+                Me.Text = sb.ToString().TrimEnd()
             Case Tipo.MigracionDuplicada
                 Dim sb As New StringBuilder()
                 sb.Append("<b>No se ha podido iniciar la migración de tu software.</b>")
@@ -117,7 +117,7 @@ Public Class frmErrorEnviar
                 sb.Length = 0
                 sb.AppendLine("IXRIREN ERP Despachos - Asistente de migración de datos")
 
-                LabelControl1.Text = sb.ToString()
+                Me.Text = sb.ToString().TrimEnd()
         End Select
     End Sub
 

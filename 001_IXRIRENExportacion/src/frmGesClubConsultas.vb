@@ -140,6 +140,7 @@ Public Class frmGesClubConsultas
             GridViewDefault.Columns("NOMBRE").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("NIF").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("LABORAL").OptionsColumn.AllowEdit = False
+            GridViewDefault.Columns("INACTIVALABORAL").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("AUTONOMOS").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("CONTABILIDAD").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("FACTURAS").OptionsColumn.AllowEdit = False

@@ -31,15 +31,15 @@ Namespace Intersoft.Biblioteca.AccesoDatos
             {Empresas.Replace("@", "CAST(0 AS BIT)"), Function(a, e) EmpresasGeneral(a, e, False)},
             {";WITH Ultimo AS (SELECT *, ROW_NUMBER() OVER (PARTITION BY NombreBD ORDER BY FechaRevision DESC) AS rn, " &
              "CASE WHEN NombreBD = {s} THEN {s} WHEN NombreBD LIKE {s} THEN SUBSTRING(NombreBD,{n},{n}) WHEN NombreBD LIKE {s} THEN SUBSTRING(NombreBD,{n},{n}) " &
-             "WHEN NombreBD LIKE {s} THEN SUBSTRING(NombreBD,{n},{n}) ELSE {s} END AS Codigo FROM MonitoreoBackups.dbo.EstadoBasesDatos " &
-             "WHERE EstadoParaBackup = {s} OR EstadoParaBackup = {s}) SELECT CODIGO FROM Ultimo WHERE rn = {n} GROUP BY CODIGO", AddressOf Danadas},
+             "WHEN NombreBD LIKE {s} THEN SUBSTRING(NombreBD,{n},{n}) ELSE {s} END AS Codigo FROM MonitoreoBackups.dbo.EstadoBasesDatos) " &
+             "SELECT CODIGO FROM Ultimo WHERE rn = {n} AND (EstadoParaBackup = {s} OR EstadoParaBackup = {s}) GROUP BY CODIGO", AddressOf Danadas},
             {"Select e.codigo from Empresas.dbo.EmpresasGeneral e where e.IdentificadorFiscal = {s}", AddressOf SinNif},
             {"SELECT CODIGO, NOMBREFISCAL AS NOMBRE FROM EMPRESAS.DBO.EMPRESASGENERAL E where (SELECT COUNT(*) from SYS.DATABASES DB " &
              "WHERE DB.NAME collate Modern_Spanish_CI_AI LIKE {s}+E.CODIGO+{s} collate Modern_Spanish_CI_AI) = {n}", AddressOf ConBases},
             {"SELECT ROW_NUMBER() OVER (ORDER BY db.name) AS Id, db.name AS DbName, SUBSTRING(db.name,{n},{n}) AS Codigo, SUBSTRING(db.name,{n},{n}) AS Ejercicio " &
              "FROM sys.databases db JOIN Empresas.dbo.EmpresasGeneral e ON e.Codigo COLLATE Modern_Spanish_CI_AS = SUBSTRING(db.name,{n},{n}) COLLATE Modern_Spanish_CI_AS " &
              "LEFT JOIN Empresas.dbo.MiTablaControl mc ON mc.DbName COLLATE Modern_Spanish_CI_AS = db.name COLLATE Modern_Spanish_CI_AS " &
-             "WHERE db.name LIKE {s} AND (e.Contabilidad = {n} AND e.Autonomos = {n}) AND db.state_desc = {s} AND mc.DbName IS NOT NULL", AddressOf Revisables}
+             "WHERE db.name LIKE {s} AND (e.Contabilidad = {n} AND e.Autonomos = {n}) AND db.state_desc = {s} AND mc.DbName IS NULL", AddressOf Revisables}
         }
 
         Public Sub New(servidor As String, usuario As String, password As String)
@@ -226,10 +226,9 @@ Namespace Intersoft.Biblioteca.AccesoDatos
                          End Function
             Dim dt = Tabla("CODIGO", GetType(String))
             Dim ultimas = Filas(e, "MonitoreoBackups.dbo.EstadoBasesDatos").
-                Where(Function(r) Igual(Texto(r, "EstadoParaBackup"), a(12)) OrElse Igual(Texto(r, "EstadoParaBackup"), a(13))).
                 GroupBy(Function(r) Texto(r, "NombreBD").TrimEnd(), StringComparer.OrdinalIgnoreCase).
-                Select(Function(g) g.OrderByDescending(Function(r) Columna(r, "FechaRevision").Value(Of DateTime)()).ElementAtOrDefault(CInt(a(14)) - 1)).
-                Where(Function(r) r IsNot Nothing)
+                Select(Function(g) g.OrderByDescending(Function(r) Columna(r, "FechaRevision").Value(Of DateTime)()).ElementAtOrDefault(CInt(a(12)) - 1)).
+                Where(Function(r) r IsNot Nothing AndAlso (Igual(Texto(r, "EstadoParaBackup"), a(13)) OrElse Igual(Texto(r, "EstadoParaBackup"), a(14))))
             For Each c In ultimas.Select(Function(r) codigo(Texto(r, "NombreBD"))).Distinct(StringComparer.OrdinalIgnoreCase)
                 dt.Rows.Add(c)
             Next
@@ -264,10 +263,9 @@ Namespace Intersoft.Biblioteca.AccesoDatos
                 Dim n = Texto(d, "name")
                 If Not Como(n, a(6)) OrElse Not Igual(Texto(d, "state_desc"), a(9)) Then Continue For
                 For Each r In empresas.Where(Function(x) Igual(Texto(x, "Codigo"), Subcadena(n, a(4), a(5))) AndAlso BitEs(x, "Contabilidad", a(7)) AndAlso BitEs(x, "Autonomos", a(8)))
-                    For Each mc In mcs.Where(Function(x) Igual(Texto(x, "DbName"), n))
-                        id += 1
-                        dt.Rows.Add(id, n, Subcadena(n, a(0), a(1)), Subcadena(n, a(2), a(3)))
-                    Next
+                    If mcs.Any(Function(x) Igual(Texto(x, "DbName"), n)) Then Continue For
+                    id += 1
+                    dt.Rows.Add(id, n, Subcadena(n, a(0), a(1)), Subcadena(n, a(2), a(3)))
                 Next
             Next
             Return dt

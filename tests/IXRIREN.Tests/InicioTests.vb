@@ -122,9 +122,11 @@ Public Class InicioTests
         Dim diario = datos & ".journal"
         Dim drTraspaso = New App().GetTraspasoAsync(New Guid(IdWizard)).Result
 
-        ' A common database missing: it is created; the statements reach the server.
+        ' A common database missing: it is created; the statements reach the server. The control
+        ' table is empty, so the yearly databases of 00020 are classified into it.
         Dim estado = JObject.Parse(File.ReadAllText(datos))
         CType(estado("sys.databases"), JArray).Single(Function(d) d("name").ToString() = "Empresa_00020_Comun").Remove()
+        CType(estado("Empresas.dbo.MiTablaControl"), JArray).Clear()
         File.WriteAllText(datos, estado.ToString())
         Call New App().RepairData(drTraspaso).Wait()
         Assert.Contains("Empresa_00020_Comun", File.ReadAllText(datos))

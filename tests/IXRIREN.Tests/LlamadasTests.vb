@@ -15,6 +15,8 @@ Public Class LlamadasTests
         Assert.Equal(49.9, app.PrecioAsync("01234").Result)
         Assert.Equal("15.0.2000.5", app.GetVersion())
         Assert.Equal(2019, app.GetMinimoEjercicio())
+        Datos(Sub(j) j("sys.databases") = New JArray())
+        Assert.Equal(2017, app.GetMinimoEjercicio())
         Dim id As New Guid(IdWizard)
         app.Pause(app.GetTraspasoAsync(id).Result).Wait()
         Assert.Equal(MigrationState.Paused, CType(Guardada(id).State, MigrationState))

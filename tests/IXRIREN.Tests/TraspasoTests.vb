@@ -114,6 +114,15 @@ Public Class TraspasoTests
         Dim vacia = app.NuevoTraspasoAsync().Result
         Dim ex = Assert.Throws(Of OperationCanceledException)(Sub() app.Iniciar(vacia, {}, "").GetAwaiter().GetResult())
         Assert.Equal("El traspaso no tiene ninguna empresa seleccionada.", ex.Message)
+
+        ' With no Imagenes folder the plan is still built.
+        Dim imagenes = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Imagenes")
+        Directory.Move(imagenes, imagenes & "_aparte")
+        Try
+            Assert.True(app.PrediccionDeTiempoAsync(vacia, Empresas(app, vacia, "00012"), "00012").Result.TotalMinutes > 0)
+        Finally
+            Directory.Move(imagenes & "_aparte", imagenes)
+        End Try
     End Sub
 
     <Fact>
@@ -181,6 +190,8 @@ Public Class TraspasoTests
         ' The damaged database: no upload changes its state.
         Dim db = r.GetDatabasesCDARows().Single(Function(x) x.Name = "Club_00031_2023")
         Esperar(Function() Cola(r.ID).Exists().Value)
+        ' A message that cannot be read is passed over and left in the queue.
+        Cola(r.ID).SendMessage("no es base64")
         Enviar(r.ID, "Companies", empresa.ID, CompanyState.Imported)
         Enviar(r.ID, "DatabasesCDA", db.ID, DatabaseState.RestoreDB)
         Esperar(Function() empresa.State = CompanyState.Imported AndAlso db.State = DatabaseState.RestoreDB)
@@ -188,7 +199,11 @@ Public Class TraspasoTests
         Enviar(r.ID, "Migrations", r.ID, MigrationState.Completed)
         Esperar(Function() finalizado)
         Assert.Equal(MigrationState.Completed, CType(r.State, MigrationState))
-        Esperar(Function() Cola(r.ID).GetProperties().Value.ApproximateMessagesCount = 0)
+        Esperar(Function() Cola(r.ID).GetProperties().Value.ApproximateMessagesCount = 1)
+        ' Once completed, the receiver stops: a later message stays unread.
+        Enviar(r.ID, "DatabasesCDA", db.ID, DatabaseState.Uploading)
+        Threading.Thread.Sleep(6000)
+        Assert.Equal(DatabaseState.RestoreDB, CType(db.State, DatabaseState))
     End Sub
 
 End Class
