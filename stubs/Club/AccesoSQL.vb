@@ -261,9 +261,8 @@ Namespace Intersoft.Biblioteca.AccesoDatos
             Dim id = 0L
             For Each d In Filas(e, "sys.databases").OrderBy(Function(x) Texto(x, "name"), StringComparer.OrdinalIgnoreCase)
                 Dim n = Texto(d, "name")
-                If Not Como(n, a(6)) OrElse Not Igual(Texto(d, "state_desc"), a(9)) Then Continue For
+                If Not Como(n, a(6)) OrElse Not Igual(Texto(d, "state_desc"), a(9)) OrElse mcs.Any(Function(x) Igual(Texto(x, "DbName"), n)) Then Continue For
                 For Each r In empresas.Where(Function(x) Igual(Texto(x, "Codigo"), Subcadena(n, a(4), a(5))) AndAlso BitEs(x, "Contabilidad", a(7)) AndAlso BitEs(x, "Autonomos", a(8)))
-                    If mcs.Any(Function(x) Igual(Texto(x, "DbName"), n)) Then Continue For
                     id += 1
                     dt.Rows.Add(id, n, Subcadena(n, a(0), a(1)), Subcadena(n, a(2), a(3)))
                 Next

@@ -142,7 +142,8 @@ Namespace ServicioWeb
                     colaMensajes.CreateIfNotExists()
                     Return Destino(colaMensajes.GenerateSasUri(QueueSasPermissions.Read Or QueueSasPermissions.Add Or QueueSasPermissions.Update Or QueueSasPermissions.Process, DateTimeOffset.UtcNow.AddDays(1)))
                 Case p.Length >= 4 AndAlso ruta Like "DELETE QueueMessage/*"
-                    ' A pop receipt may hold a slash: the rest of the path is the receipt.
+                    ' A pop receipt may hold a slash, which Mono's HttpListener unescapes in Url even when
+                    ' sent as %2F: the rest of the path is the receipt.
                     Cola(p(1)).DeleteMessage(p(2), String.Join("/", p.Skip(3)))
                     codigo = 204
                     Return ""
