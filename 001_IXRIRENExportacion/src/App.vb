@@ -53,7 +53,7 @@ Public Class App
 
         ' Rellenar las bases de datos
         Dim databaseNames = GetBasesDatos()
-        Dim allowAplications = (New Usuario()).AllowAplications
+        Dim allowApplications = (New Usuario()).AllowApplications
         For Each dr In empresas
             Dim drEmpresa As IXRIREN.Common.MigrationDataSet.CompaniesRow = dsMigration.Companies.NewCompaniesRow()
             drEmpresa.ID = Guid.NewGuid
@@ -72,9 +72,9 @@ Public Class App
             dsMigration.Companies.AddCompaniesRow(drEmpresa)
 
 
-            ' A payroll row is added only when the user's AllowAplications includes PayRoll and
+            ' A payroll row is added only when the user's AllowApplications includes PayRoll and
             ' the company row's LABORAL column is true.
-            If allowAplications.HasFlag(IXRIREN.Exportacion.App.Applications.PayRoll) AndAlso dr.Item("LABORAL") Then
+            If allowApplications.HasFlag(IXRIREN.Exportacion.App.Applications.PayRoll) AndAlso dr.Item("LABORAL") Then
                 Dim drNomina As IXRIREN.Common.MigrationDataSet.PayrollsRow = dsMigration.Payrolls.NewPayrollsRow()
                 drNomina.ID = Guid.NewGuid
                 drNomina.CompanyID = drEmpresa.ID
@@ -428,7 +428,7 @@ Public Class App
             Dim totalDatabases = dsMigration.DatabasesCDA.Select().Where(Function(x As IXRIREN.Common.MigrationDataSet.DatabasesCDARow) x.State = IXRIREN.Common.DatabaseState.PendingBackup).Count()
 
             ' Obtener la información del contenedor
-            Dim strInfo As String = Await Client.GEt_TransferManagement_Write_Async(drTraspaso.ID)
+            Dim strInfo As String = Await Client.GET_TransferManagement_Write_Async(drTraspaso.ID)
             ' The container client is built from the URL alone, with no separate credential. Any
             ' access it needs must therefore be carried in destinationUrl.
             Dim jsoninfo = JsonConvert.DeserializeObject(strInfo)
@@ -606,7 +606,7 @@ Public Class App
             Dim semaphore = New SemaphoreSlim(My.Settings.MaxUploadImages)
 
             ' Obtener la información del contenedor
-            Dim strInfo As String = Await client.GEt_TransferManagement_Write_Async(drTraspaso.ID)
+            Dim strInfo As String = Await client.GET_TransferManagement_Write_Async(drTraspaso.ID)
             Dim jsoninfo = JsonConvert.DeserializeObject(strInfo)
             Dim _containerClient = New BlobContainerClient(New Uri(Convert.ToString(jsoninfo("destinationUrl"))))
 
@@ -916,16 +916,16 @@ Public Class App
                                        ' completion check succeed. If processing fails first, the
                                        ' message stays in the queue and becomes visible again after
                                        ' its visibility timeout.
-                                       Dim sqlMessageQueue As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)).ToString())
+                                       Dim mensaje As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)).ToString())
 
 
                                        ' Actualizar el estado de base de datos
                                        SyncLock drTraspaso.Table.DataSet
-                                           CType(drTraspaso.Table.DataSet, IXRIREN.Common.MigrationDataSet).UpdateState(sqlMessageQueue)
+                                           CType(drTraspaso.Table.DataSet, IXRIREN.Common.MigrationDataSet).UpdateState(mensaje)
                                        End SyncLock
 
                                        ' Mapeamos el estado del traspaso si ha sido completado
-                                       If (sqlMessageQueue.TableName = New IXRIREN.Common.MigrationDataSet.MigrationsDataTable().TableName) AndAlso sqlMessageQueue.State = IXRIREN.Common.MigrationState.Completed Then
+                                       If (mensaje.TableName = New IXRIREN.Common.MigrationDataSet.MigrationsDataTable().TableName) AndAlso mensaje.State = IXRIREN.Common.MigrationState.Completed Then
                                            ' This event is raised from a pool thread. A handler that
                                            ' touches forms must marshal to the UI thread.
                                            RaiseEvent TraspasoFinalizado(Me, EventArgs.Empty)
@@ -1293,33 +1293,33 @@ Public Class App
                 ' leaves out the system databases. The CASE picks the first matching rule, so
                 ' corruption outranks unavailability, which outranks a missing or
                 ' older-than-30-days CHECKDB.
-                Sql.AppendLine(" INSERT INTO MonitoreoBackups.dbo.EstadoBasesDatos ")
-                Sql.AppendLine("     (NombreBD, DatabaseId, Estado, AccesoUsuario, UltimoCheckDbOK, PaginasSospechosas, EstadoParaBackup) ")
-                Sql.AppendLine(" SELECT  ")
-                Sql.AppendLine("     d.name, ")
-                Sql.AppendLine("     d.database_id, ")
-                Sql.AppendLine("     d.state_desc, ")
-                Sql.AppendLine("     d.user_access_desc, ")
-                Sql.AppendLine("     CAST(DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') AS DATETIME), ")
-                Sql.AppendLine("     ISNULL(sp.PaginasSospechosas, 0), ")
-                Sql.AppendLine("     CASE  ")
-                Sql.AppendLine("         WHEN d.state_desc IN ('SUSPECT', 'RECOVERY_PENDING', 'EMERGENCY') THEN 'CORRUPTA' ")
-                Sql.AppendLine("         WHEN sp.PaginasSospechosas > 0 THEN 'CORRUPTA' ")
-                Sql.AppendLine("         WHEN d.state_desc <> 'ONLINE' THEN 'NO DISPONIBLE' ")
-                Sql.AppendLine("         WHEN DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') IS NULL  ")
-                Sql.AppendLine("              OR DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') < DATEADD(DAY, -30, GETDATE())  ")
-                Sql.AppendLine("             THEN 'SIN VERIFICAR' ")
-                Sql.AppendLine("         ELSE 'OK' ")
-                Sql.AppendLine("     END ")
-                Sql.AppendLine(" FROM sys.databases d ")
-                Sql.AppendLine(" OUTER APPLY ( ")
-                Sql.AppendLine("     SELECT COUNT(*) AS PaginasSospechosas ")
-                Sql.AppendLine("     FROM msdb.dbo.suspect_pages sp ")
-                Sql.AppendLine("     WHERE sp.database_id = d.database_id ")
+                sql.AppendLine(" INSERT INTO MonitoreoBackups.dbo.EstadoBasesDatos ")
+                sql.AppendLine("     (NombreBD, DatabaseId, Estado, AccesoUsuario, UltimoCheckDbOK, PaginasSospechosas, EstadoParaBackup) ")
+                sql.AppendLine(" SELECT  ")
+                sql.AppendLine("     d.name, ")
+                sql.AppendLine("     d.database_id, ")
+                sql.AppendLine("     d.state_desc, ")
+                sql.AppendLine("     d.user_access_desc, ")
+                sql.AppendLine("     CAST(DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') AS DATETIME), ")
+                sql.AppendLine("     ISNULL(sp.PaginasSospechosas, 0), ")
+                sql.AppendLine("     CASE  ")
+                sql.AppendLine("         WHEN d.state_desc IN ('SUSPECT', 'RECOVERY_PENDING', 'EMERGENCY') THEN 'CORRUPTA' ")
+                sql.AppendLine("         WHEN sp.PaginasSospechosas > 0 THEN 'CORRUPTA' ")
+                sql.AppendLine("         WHEN d.state_desc <> 'ONLINE' THEN 'NO DISPONIBLE' ")
+                sql.AppendLine("         WHEN DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') IS NULL  ")
+                sql.AppendLine("              OR DATABASEPROPERTYEX(d.name, 'LastGoodCheckDbTime') < DATEADD(DAY, -30, GETDATE())  ")
+                sql.AppendLine("             THEN 'SIN VERIFICAR' ")
+                sql.AppendLine("         ELSE 'OK' ")
+                sql.AppendLine("     END ")
+                sql.AppendLine(" FROM sys.databases d ")
+                sql.AppendLine(" OUTER APPLY ( ")
+                sql.AppendLine("     SELECT COUNT(*) AS PaginasSospechosas ")
+                sql.AppendLine("     FROM msdb.dbo.suspect_pages sp ")
+                sql.AppendLine("     WHERE sp.database_id = d.database_id ")
                 ' Only suspect_pages rows with event types 1 to 3 are counted.
-                Sql.AppendLine("       AND sp.event_type IN (1,2,3) ")
-                Sql.AppendLine(" ) sp ")
-                Sql.AppendLine(" WHERE d.database_id > 4; ")
+                sql.AppendLine("       AND sp.event_type IN (1,2,3) ")
+                sql.AppendLine(" ) sp ")
+                sql.AppendLine(" WHERE d.database_id > 4; ")
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
@@ -1586,9 +1586,9 @@ Public Class App
         End If
         If DirectorioDatos Is Nothing Then Return retval
 
-        For Each drEmrpesa In companies
+        For Each drEmpresa In companies
             ' A company without a folder under Datos adds no images.
-            Dim directorioEmpresas As New DirectoryInfo(Path.Combine(DirectorioDatos.FullName, drEmrpesa.Code))
+            Dim directorioEmpresas As New DirectoryInfo(Path.Combine(DirectorioDatos.FullName, drEmpresa.Code))
             If directorioEmpresas.Exists Then
                 directorioEmpresas.GetFiles("*.*", SearchOption.AllDirectories).ForEach(Sub(x)
                                                                                             retval.Add(x.FullName.ToUpper)

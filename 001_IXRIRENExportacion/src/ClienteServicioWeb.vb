@@ -367,7 +367,7 @@ Public Class ClienteServicioWeb
         End Using
     End Function
 
-    Public Async Function GEt_TransferManagement_Write_Async(IDTraspaso As Guid) As Task(Of String)
+    Public Async Function GET_TransferManagement_Write_Async(IDTraspaso As Guid) As Task(Of String)
         Dim url As Uri, relativeAction As String, response As HttpResponseMessage, str As String
 
         url = Nothing

@@ -72,7 +72,7 @@ Partial Public Class MainForm
         Me.BarEditItemEstilo.EditValue = Me.RibbonControlEmpresas.RibbonStyle
     End Sub
 
-    Private Sub frmMenuDev_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Configurar reads Me.app, which the constructor sets. The TabController must exist before
         ' the click handler below runs, because that handler calls BuscarTab on it.
         Me.Configurar()
@@ -196,7 +196,7 @@ Partial Public Class MainForm
         Return sl
     End Function
 
-    Public Shared Async Sub IniciarNavedador(ByVal Navegador As WebView2, ByVal NombreAplicacion As String)
+    Public Shared Async Sub IniciarNavegador(ByVal Navegador As WebView2, ByVal NombreAplicacion As String)
         Try
             ' Each application name gets its own WebView2 data folder. For example, "Exportacion"
             ' uses %LOCALAPPDATA%\Club_del_Asesor\Exportacion_Webview2.

@@ -42,21 +42,21 @@ Module Module1
         ' No form exists yet, so startup blocks here until the service answers.
         idTraspaso = myApp.ExisteTraspasoActivoAsync.ConfigureAwait(False).GetAwaiter().GetResult()
 
-        Dim idTraspasoRow As MigrationDataSet.MigrationsRow = Nothing
+        Dim drTraspaso As MigrationDataSet.MigrationsRow = Nothing
         If Not idTraspaso.HasValue Then
             ' No existe ningún traspaso, creamos uno.
-            idTraspasoRow = myApp.NuevoTraspasoAsync.ConfigureAwait(False).GetAwaiter().GetResult()
-            idTraspaso = idTraspasoRow.ID
+            drTraspaso = myApp.NuevoTraspasoAsync.ConfigureAwait(False).GetAwaiter().GetResult()
+            idTraspaso = drTraspaso.ID
         Else
-            idTraspasoRow = myApp.GetTraspasoAsync(idTraspaso.Value).ConfigureAwait(False).GetAwaiter().GetResult()
+            drTraspaso = myApp.GetTraspasoAsync(idTraspaso.Value).ConfigureAwait(False).GetAwaiter().GetResult()
         End If
 
         Dim formPantalla As DevExpress.XtraEditors.XtraForm
         ' Only the Wizard state reopens setup. Every other state goes to the main screen.
-        If idTraspasoRow.State = MigrationState.Wizard Then
-            formPantalla = New frmWizard(idTraspasoRow, myApp)
+        If drTraspaso.State = MigrationState.Wizard Then
+            formPantalla = New frmWizard(drTraspaso, myApp)
         Else
-            formPantalla = New MainForm(idTraspasoRow, False, myApp)
+            formPantalla = New MainForm(drTraspaso, False, myApp)
         End If
 
 
@@ -120,11 +120,11 @@ Module Module1
                 ' If the crash happens before idTraspaso is set, this throws and the Catch
                 ' swallows it. The file entry has already been written.
                 Dim json As JArray = JsonConvert.DeserializeObject(wb.GET_Traspasos_PorID_Async(idTraspaso.Value).GetAwaiter().GetResult())
-                Dim idTraspasoRow As MigrationDataSet.MigrationsRow = migDataSet.ConvertToMigration(json).FirstOrDefault
-                If idTraspasoRow IsNot Nothing Then
+                Dim drTraspaso As MigrationDataSet.MigrationsRow = migDataSet.ConvertToMigration(json).FirstOrDefault
+                If drTraspaso IsNot Nothing Then
                     ' Only states up to Check are overwritten with ErrorEnConsola. Later states
                     ' keep their value but still receive the log.
-                    If idTraspasoRow.State <= Convert.ToInt32(MigrationState.Check) Then
+                    If drTraspaso.State <= Convert.ToInt32(MigrationState.Check) Then
                         wb.PUT_Traspasos_Async(idTraspaso.Value, MigrationState.ErrorEnConsola).ConfigureAwait(False).GetAwaiter().GetResult()
                     End If
                     wb.POST_Log_Async(idTraspaso.Value, idTraspaso, Convert.ToInt32(1), sb.ToString()).ConfigureAwait(False).GetAwaiter().GetResult()

@@ -56,21 +56,21 @@ Public Class P4
             If RadioGroupOpciones.SelectedIndex = 0 Then
                 ejercicio = app.GetMinimoEjercicio
             ElseIf RadioGroupOpciones.SelectedIndex = 1 Then
-                Dim minimo2 As Integer = DateTime.Now.Year - 5
+                Dim minimoRecomendado As Integer = DateTime.Now.Year - 5
                 ' This is the same month rule as in the custom combo, so both options start on the
                 ' same year.
                 If DateTime.Now.Month > 6 Then
                     ' El ejercicio estará en marcha. Coje 5 ejercicios incluido el actual
-                    minimo2 = DateTime.Now.Year - 5
+                    minimoRecomendado = DateTime.Now.Year - 5
                 Else
-                    minimo2 = DateTime.Now.Year - 6
+                    minimoRecomendado = DateTime.Now.Year - 6
                 End If
                 ' The later of the two years is kept, so the start is never before the first
                 ' existing year.
-                If app.GetMinimoEjercicio > minimo2 Then
+                If app.GetMinimoEjercicio > minimoRecomendado Then
                     ejercicio = app.GetMinimoEjercicio
                 Else
-                    ejercicio = minimo2
+                    ejercicio = minimoRecomendado
                 End If
             Else
                 ' The combo's text, a year picked from the list or typed, is converted to Integer

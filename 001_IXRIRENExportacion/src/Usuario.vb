@@ -5,7 +5,7 @@ Public Class Usuario
     Public Property SqlServer As String
     Public Property Email As String
     Public Property Phone As String
-    Public Property AllowAplications As App.Applications
+    Public Property AllowApplications As App.Applications
 
     Friend Sub New()
 
@@ -36,21 +36,21 @@ Public Class Usuario
             End Try
 
             Dim fich = System.Xml.Linq.XDocument.Parse(texto)
-            Dim disingo = fich.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "DATOS_USUARIO").FirstOrDefault()
-            If disingo IsNot Nothing Then
-                Me.Name = disingo.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "NOMBRE").First().Value
-                Me.Email = disingo.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "EMAIL").First().Value
+            Dim datosUsuario = fich.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "DATOS_USUARIO").FirstOrDefault()
+            If datosUsuario IsNot Nothing Then
+                Me.Name = datosUsuario.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "NOMBRE").First().Value
+                Me.Email = datosUsuario.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "EMAIL").First().Value
                 Me.Phone = ""
             End If
 
 
             Dim apis = fich.Descendants().Where(Function(x) x.Name.LocalName.ToUpper() = "APLICACIONES").Descendants().Select(Function(x) x.Name.LocalName.ToUpper().Replace("APLICACION_", "")).ToList()
-            Me.AllowAplications = App.Applications.None
+            Me.AllowApplications = App.Applications.None
             If apis.Contains("19") Or apis.Contains("16") Then
-                Me.AllowAplications = Me.AllowAplications Or App.Applications.Gesclub
+                Me.AllowApplications = Me.AllowApplications Or App.Applications.Gesclub
             End If
             If apis.Contains("06") Or apis.Contains("03") Or apis.Contains("04") Or apis.Contains("10") Then
-                Me.AllowAplications = Me.AllowAplications Or App.Applications.PayRoll
+                Me.AllowApplications = Me.AllowApplications Or App.Applications.PayRoll
             End If
         End If
     End Sub

@@ -104,7 +104,7 @@ Public Class frmGesClubConsultas
         Throw New NotImplementedException
     End Sub
 
-    Private Sub frmContabilidadConsultas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmGesClubConsultas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CargarVistas()
     End Sub
 
@@ -271,11 +271,11 @@ Public Class frmGesClubConsultas
     End Sub
 
     Public Shared Sub CrearColumnna(GridView As RepositoryItemLookUpEdit, NombreCampoObjeto As String, NombreMostrar As String, Tamaño As Integer, Alineacion As DevExpress.Utils.HorzAlignment)
-        Dim CampoFecha As New DevExpress.XtraEditors.Controls.LookUpColumnInfo
-        CampoFecha.Caption = NombreMostrar
-        CampoFecha.FieldName = NombreCampoObjeto
-        CampoFecha.Width = Tamaño
-        GridView.Columns.Add(CampoFecha)
+        Dim columna As New DevExpress.XtraEditors.Controls.LookUpColumnInfo
+        columna.Caption = NombreMostrar
+        columna.FieldName = NombreCampoObjeto
+        columna.Width = Tamaño
+        GridView.Columns.Add(columna)
         GridView.Columns.Item(NombreCampoObjeto).Visible = True
     End Sub
 

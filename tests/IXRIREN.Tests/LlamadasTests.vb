@@ -41,7 +41,7 @@ Public Class LlamadasTests
         Dim id = Guid.NewGuid()
         Assert.True(c.POST_Log_Async(id, Nothing, MessageState.Failed, "fallo").Result.IsSuccessStatusCode)
         Assert.Equal("fallo", servicio.Logs(0)("detail").ToString())
-        Assert.Contains($"/{id}?", c.GEt_TransferManagement_Write_Async(id).Result)
+        Assert.Contains($"/{id}?", c.GET_TransferManagement_Write_Async(id).Result)
         Assert.Contains($"/{id}?", c.GET_QueueMessage_PorIDTraspaso_Async(id).Result)
         ' A message read from the queue is deleted once.
         Dim cola As New QueueClient(New Uri(JObject.Parse(c.GET_Mensajes_PorIDTraspaso_Async(id).Result)("destinationUrl").ToString()))
@@ -60,7 +60,7 @@ Public Class LlamadasTests
             f.XtraTabControlPestañas.TabPages.Add("Otra", "")
             f.CerrarPestañasYCambiarEmpresa()
             Assert.Equal({"XtraTabPageInicio", "Empresas"}, f.XtraTabControlPestañas.TabPages.Cast(Of TabPage).Select(Function(p) p.Name))
-            MainForm.IniciarNavedador(f.WebBrowser, "Pruebas")
+            MainForm.IniciarNavegador(f.WebBrowser, "Pruebas")
             Assert.Equal(DialogResult.OK, New frmAvisoPostTraspaso().ShowDialog())
             Dim espera As New WaitForm With {.Message = "Iniciando..."}
             espera.Show()
