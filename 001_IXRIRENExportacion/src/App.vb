@@ -47,7 +47,7 @@ Public Class App
     ''' from FiscalYearFrom on, DatabasesCDA rows with upload priorities, and one Images row per
     ''' file. Every row gets a new Guid. Nothing is sent to the server here.
     ''' </summary>
-    Private Function SetDataSetIniciar(drTraspaso As IXRIREN.Common.MigrationDataSet.MigrationsRow, empresas() As System.Data.DataRow, codigoEmpresaAsesor As String)
+    Private Sub SetDataSetIniciar(drTraspaso As IXRIREN.Common.MigrationDataSet.MigrationsRow, empresas() As System.Data.DataRow, codigoEmpresaAsesor As String)
 
         Dim dsMigration As IXRIREN.Common.MigrationDataSet = drTraspaso.Table.DataSet
 
@@ -179,7 +179,7 @@ Public Class App
             drImage.State = IXRIREN.Common.ImageState.Pending
             dsMigration.Images.AddImagesRow(drImage)
         Next
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Gzips rutaOriginal into rutaDestinoGz, replacing any file already there. The source is
@@ -303,7 +303,7 @@ Public Class App
                 Dim client As New ClienteServicioWeb()
 
                 ' Reactivamos los envíos de bases de datos
-                If drTraspaso.State = Convert.ToInt32(IXRIREN.Common.MigrationState.Stopped) Or drTraspaso.State = Convert.ToInt32(IXRIREN.Common.MigrationState.Paused) Then
+                If drTraspaso.State = IXRIREN.Common.MigrationState.Stopped Or drTraspaso.State = IXRIREN.Common.MigrationState.Paused Then
                     ' This call is not awaited and its result is ignored. The event and the
                     ' uploads start without waiting for the service to confirm the state.
                     Task.Run(Async Function()
@@ -526,7 +526,7 @@ Public Class App
                                                              ' upload tasks and the queue receiver,
                                                              ' so writes to it take its lock.
                                                              SyncLock dsMigration
-                                                                 drDatabase.State = Convert.ToInt32(IXRIREN.Common.DatabaseState.Uploading)
+                                                                 drDatabase.State = IXRIREN.Common.DatabaseState.Uploading
                                                              End SyncLock
                                                          Else
                                                              Throw New System.Exception($"Error uploading database {drDatabase.ID}")
@@ -577,7 +577,7 @@ Public Class App
             For Each item In _MsgError
                 ' One Blocked log entry per database, carrying the last error message recorded for
                 ' it.
-                Await Client.POST_Log_Async(drTraspaso.ID, item.Key, Convert.ToInt32(MessageState.Blocked), item.Value)
+                Await Client.POST_Log_Async(drTraspaso.ID, item.Key, MessageState.Blocked, item.Value)
             Next
 
         Catch ex As Exception
@@ -647,7 +647,7 @@ Public Class App
                                                          Dim state As Boolean = Await client.PUT_Image_Async(drImage.ID, IXRIREN.Common.ImageState.Uploading)
                                                          If (state) Then
                                                              SyncLock dsMigration
-                                                                 drImage.State = Convert.ToInt32(IXRIREN.Common.ImageState.Uploading)
+                                                                 drImage.State = IXRIREN.Common.ImageState.Uploading
                                                              End SyncLock
                                                          Else
                                                              Throw New System.Exception($"Error uploading image {drImage.ID}")
@@ -752,7 +752,7 @@ Public Class App
 
         dsMigration.Migrations.AddMigrationsRow(drMigration)
 
-        Return Await System.Threading.Tasks.Task.FromResult(Of IXRIREN.Common.MigrationDataSet.MigrationsRow)(drMigration)
+        Return drMigration
 
     End Function
 
@@ -859,7 +859,7 @@ Public Class App
 
         Dim client As New ClienteServicioWeb()
         Dim prediction As Integer = Await client.GET_Traspasos_Prediction_Async(ds.DatabasesCDA.Count, ds.FiscalYears.Count, ds.Payrolls.Count, ds.Images.Count, ds.Companies.Count)
-        Return TimeSpan.FromMinutes(Convert.ToDouble(prediction))
+        Return TimeSpan.FromMinutes(prediction)
 
     End Function
 
@@ -879,8 +879,7 @@ Public Class App
         Dim Client As New ClienteServicioWeb()
 
         ' Obtenemos el servicio de cola de mensajes
-        Dim xsm = Client.GET_QueueMessage_PorIDTraspaso_Async(drTraspaso.ID)
-        Dim str = Await xsm
+        Dim str = Await Client.GET_QueueMessage_PorIDTraspaso_Async(drTraspaso.ID)
         Dim json = JsonConvert.DeserializeObject(str)
         Dim _Queue = New QueueClient(New Uri(Convert.ToString(json("destinationUrl"))))
 
@@ -904,7 +903,6 @@ Public Class App
             End If
 
             ' Procesar cada mensaje
-            Dim tasks As New List(Of Task)
             For Each msg As QueueMessage In response.Value
                 Try
                     Await Task.Run(Async Function()
@@ -916,7 +914,7 @@ Public Class App
                                        ' completion check succeed. If processing fails first, the
                                        ' message stays in the queue and becomes visible again after
                                        ' its visibility timeout.
-                                       Dim mensaje As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)).ToString())
+                                       Dim mensaje As IXRIREN.Common.MessageState = Newtonsoft.Json.JsonConvert.DeserializeObject(Of IXRIREN.Common.MessageState)(System.Text.Encoding.UTF8.GetString(System.Convert.FromBase64String(ms)))
 
 
                                        ' Actualizar el estado de base de datos
@@ -934,7 +932,7 @@ Public Class App
 
 
                                        ' Una vez procesado, eliminamos el mensaje                            
-                                       Dim deleteMessage = Await _Queue.DeleteMessageAsync(msg.MessageId, msg.PopReceipt)
+                                       Await _Queue.DeleteMessageAsync(msg.MessageId, msg.PopReceipt)
 
 
                                    End Function)
@@ -942,9 +940,6 @@ Public Class App
                     WriteLine($" Mensaje {msg.MessageId} Error {ex.Message}")
                 End Try
             Next
-
-            ' Espera a que todas las tareas de procesamiento de mensajes se completen
-            Await Task.WhenAll(tasks)
 
         Loop Until cts.IsCancellationRequested
     End Sub
@@ -995,12 +990,12 @@ Public Class App
                         Catch ex As Exception
                             ' ConfigureAwait(False) followed by GetResult blocks until the log is
                             ' posted without resuming on the caller's context.
-                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                             task.GetAwaiter().GetResult()
                         End Try
                     Next
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1021,12 +1016,12 @@ Public Class App
                             Club.RecursosComunes.BaseDatos.CrearBaseDatosEmpresaGeneral(Club.RecursosComunes.Configuracion.ServidorSQL.Nombre, Club.RecursosComunes.Configuracion.ServidorSQL.GetNombreBaseDatosEmpresaGeneral(dr.Item("Codigo").ToString()), Club.RecursosComunes.Configuracion.ServidorSQL.Usuario, Club.RecursosComunes.Configuracion.ServidorSQL.Password)
                             GesClub.Clases.BaseDatos.CrearBaseDatosEmpresaGeneral(Club.RecursosComunes.Configuracion.ServidorSQL.Nombre, Club.RecursosComunes.Configuracion.ServidorSQL.GetNombreBaseDatosEmpresaGeneral(dr.Item("Codigo").ToString()), Club.RecursosComunes.Configuracion.ServidorSQL.Usuario, Club.RecursosComunes.Configuracion.ServidorSQL.Password)
                         Catch ex As Exception
-                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                             task.GetAwaiter().GetResult()
                         End Try
                     Next
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1045,12 +1040,12 @@ Public Class App
                             '' Crear las bases de datos de empresas
                             Club.RecursosComunes.BaseDatos.CrearBaseDatosEmpresaComun(Club.RecursosComunes.Configuracion.ServidorSQL.Nombre, Club.RecursosComunes.Configuracion.ServidorSQL.GetNombreBaseDatosEmpresaComun(dr.Item("Codigo").ToString()), Club.RecursosComunes.Configuracion.ServidorSQL.Usuario, Club.RecursosComunes.Configuracion.ServidorSQL.Password)
                         Catch ex As Exception
-                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                             task.GetAwaiter().GetResult()
                         End Try
                     Next
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1071,12 +1066,12 @@ Public Class App
                             '' Crear las bases de datos de empresas
                             Club.RecursosComunes.BaseDatos.CrearBaseDatosEmpresaAño(Club.RecursosComunes.Configuracion.ServidorSQL.Nombre, Club.RecursosComunes.Configuracion.ServidorSQL.GetNombreBaseDatosEmpresaAño(dr.Item("Codigo").ToString(), 2026), Club.RecursosComunes.Configuracion.ServidorSQL.Usuario, Club.RecursosComunes.Configuracion.ServidorSQL.Password)
                         Catch ex As Exception
-                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                            Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                             task.GetAwaiter().GetResult()
                         End Try
                     Next
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1095,7 +1090,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1177,7 +1172,7 @@ Public Class App
 
                                                  gsqlTarea.EjecutarSQL(sqlScript.ToString())
                                              Catch ex As Exception
-                                                 Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                                                 Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                                                  task.GetAwaiter().GetResult()
                                              Finally
                                                  semaphore.Release()
@@ -1189,7 +1184,7 @@ Public Class App
                 Next
 
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1211,7 +1206,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1226,7 +1221,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1239,7 +1234,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1253,7 +1248,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1283,7 +1278,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
 
@@ -1323,7 +1318,7 @@ Public Class App
                 Try
                     gsql.EjecutarSQL(sql.ToString())
                 Catch ex As Exception
-                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(MessageState.Failed), $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
+                    Dim task = Client.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, $"{drTraspaso.CDAUser}=>{sql.ToString()}").ConfigureAwait(False)
                     task.GetAwaiter().GetResult()
                 End Try
             End Using

@@ -124,7 +124,7 @@ Module Module1
                 If drTraspaso IsNot Nothing Then
                     ' Only states up to Check are overwritten with ErrorEnConsola. Later states
                     ' keep their value but still receive the log.
-                    If drTraspaso.State <= Convert.ToInt32(MigrationState.Check) Then
+                    If drTraspaso.State <= MigrationState.Check Then
                         wb.PUT_Traspasos_Async(idTraspaso.Value, MigrationState.ErrorEnConsola).ConfigureAwait(False).GetAwaiter().GetResult()
                     End If
                     wb.POST_Log_Async(idTraspaso.Value, idTraspaso, Convert.ToInt32(1), sb.ToString()).ConfigureAwait(False).GetAwaiter().GetResult()

@@ -139,7 +139,7 @@ Public Class frmWizard
             End If
         ElseIf e.CurrentPage = Page.P3 And e.NextPage = Page.P4 Or e.CurrentPage = Page.P5 And e.NextPage = Page.P4 Then
             ' Blocks P4 while any selected company has an empty NIF.
-            If CType(P3.BindingSource1.DataSource, DataTable).Select().Where(Function(x) String.IsNullOrEmpty(CStr(x.Item("NIF"))) And CBool(System.Convert.ToString(x.Item("SELECCIONADA")))).Count() > 0 Then
+            If CType(P3.BindingSource1.DataSource, DataTable).Select().Where(Function(x) String.IsNullOrEmpty(CStr(x.Item("NIF"))) And CBool(x.Item("SELECCIONADA"))).Count() > 0 Then
                 DevExpress.XtraEditors.XtraMessageBox.Show("Existen empresas con el NIF vacío, debe rellenarlos en la aplicación del Club del Asesor para poder continuar.", "¡Atención!", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
                 e.Cancel = True
             ElseIf String.IsNullOrEmpty(CStr(P3.LookUpEditAsesoria.EditValue)) AndAlso DevExpress.XtraEditors.XtraMessageBox.Show("No se ha seleccionado la empresa de la asesoría. En caso de no proporcionarse este código tendrá que realizar manualmente algunos procesos cuando inicie la aplicación. ¿Desea continuar?", "¡Atención!", Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
@@ -195,7 +195,7 @@ Public Class frmWizard
 
             ' Set before the dialog opens so frmAvisoPreTraspaso receives the chosen fiscal year
             ' on drTraspaso.
-            Me.drTraspaso.FiscalYearFrom = Convert.ToInt32(P4.FiscalYearFrom)
+            Me.drTraspaso.FiscalYearFrom = P4.FiscalYearFrom
 
             Using frm As New frmAvisoPreTraspaso(Me._app, Me.drTraspaso, companies, CStr(P3.LookUpEditAsesoria.EditValue))
                 If frm.ShowDialog() = DialogResult.OK Then
@@ -219,7 +219,7 @@ Public Class frmWizard
                 ' Selection and fiscal year are read again from P3 and P4 at start time.
                 Dim rows As DataRow() = CType(P3.BindingSource1.DataSource, DataTable).Select()
                 Dim companies As DataRow() = rows.Where(Function(x) Convert.ToBoolean(x.Item("SELECCIONADA"))).ToArray
-                Me.drTraspaso.FiscalYearFrom = Convert.ToInt32(P4.FiscalYearFrom)
+                Me.drTraspaso.FiscalYearFrom = P4.FiscalYearFrom
                 Me.drTraspaso = Await Me._app.Iniciar(Me.drTraspaso, companies, CStr(P3.LookUpEditAsesoria.EditValue))
                 ' This form closes once the start succeeds; MainForm then runs modally and the
                 ' application exits when it closes.
