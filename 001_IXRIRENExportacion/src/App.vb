@@ -512,7 +512,7 @@ Public Class App
                                                      ' Only a 201 answer moves the row on. Any other
                                                      ' answer leaves it PendingBackup with no error
                                                      ' recorded, and the next pass backs it up again.
-                                                     If response.GetRawResponse().Status = 201 Then
+                                                     If response.GetRawResponse().Status = Net.HttpStatusCode.Created Then
                                                          Await blobClient.SetTagsAsync(tagsDict)
 
 
@@ -639,7 +639,7 @@ Public Class App
 
                                                  Using uploadFileStream As FileStream = System.IO.File.OpenRead(filePath)
                                                      Dim response = Await blobClient.UploadAsync(uploadFileStream, overwrite:=True)
-                                                     If response.GetRawResponse().Status = 201 Then
+                                                     If response.GetRawResponse().Status = Net.HttpStatusCode.Created Then
                                                          Await blobClient.SetTagsAsync(tagsDict)
 
 

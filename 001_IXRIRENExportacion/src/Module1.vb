@@ -127,7 +127,7 @@ Module Module1
                     If drTraspaso.State <= MigrationState.Check Then
                         wb.PUT_Traspasos_Async(idTraspaso.Value, MigrationState.ErrorEnConsola).ConfigureAwait(False).GetAwaiter().GetResult()
                     End If
-                    wb.POST_Log_Async(idTraspaso.Value, idTraspaso, Convert.ToInt32(1), sb.ToString()).ConfigureAwait(False).GetAwaiter().GetResult()
+                    wb.POST_Log_Async(idTraspaso.Value, idTraspaso, MessageState.Failed, sb.ToString()).ConfigureAwait(False).GetAwaiter().GetResult()
                 End If
 
             End Using

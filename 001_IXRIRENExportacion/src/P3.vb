@@ -55,7 +55,7 @@ Public Class P3
         ' Setting an index that is already 0 raises no event, so the handler is called directly to
         ' apply the "all" choice. It reads the grid's BindingSource, so this must come after
         ' DataSource is set.
-        RadioGroupOpciones.SelectedIndex = 0
+        RadioGroupOpciones.SelectedIndex = WizardEmpresas.Todas
         RadioGroupOpciones_SelectedIndexChanged(RadioGroupOpciones, EventArgs.Empty)
 
 
@@ -181,7 +181,7 @@ Public Class P3
         Dim Drs As DataRow() = DirectCast(DirectCast(GridControlConsulta.DataSource, BindingSource).DataSource, DataTable).Select()
 
 
-        If RadioGroupOpciones.SelectedIndex = 0 Then
+        If RadioGroupOpciones.SelectedIndex = WizardEmpresas.Todas Then
 
             'Seleccionar todas 
 
@@ -196,7 +196,7 @@ Public Class P3
             Next
 
 
-        ElseIf RadioGroupOpciones.SelectedIndex = 1 Then
+        ElseIf RadioGroupOpciones.SelectedIndex = WizardEmpresas.SoloActivas Then
 
             'Seleccionar todas activas
             GridViewDefault.OptionsBehavior.ReadOnly = True
@@ -213,7 +213,7 @@ Public Class P3
 
             Next
 
-        ElseIf RadioGroupOpciones.SelectedIndex = 2 Then
+        ElseIf RadioGroupOpciones.SelectedIndex = WizardEmpresas.Personalizada Then
 
             'Seleccionar todas personalizadas
             GridViewDefault.OptionsBehavior.ReadOnly = False

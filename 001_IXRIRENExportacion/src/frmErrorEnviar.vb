@@ -135,7 +135,7 @@ Public Class frmErrorEnviar
         Dim App As New App
         Select Case _tipo
             Case Tipo.SqlServer
-                Await GesClubWeb.POST_Log_Async(Guid.Empty, Nothing, Convert.ToInt32(1), String.Format("Error al iniciar la migración del {0} por versión de SQL Server, Version {1} ", _CDAUser, App.GetVersion()))
+                Await GesClubWeb.POST_Log_Async(Guid.Empty, Nothing, MessageState.Failed, String.Format("Error al iniciar la migración del {0} por versión de SQL Server, Version {1} ", _CDAUser, App.GetVersion()))
         End Select
         Application.Exit()
     End Sub

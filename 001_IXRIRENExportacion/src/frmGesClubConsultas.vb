@@ -117,25 +117,25 @@ Public Class frmGesClubConsultas
             ' Columns are rebuilt on every refresh, so settings made on the old columns are lost
             ' here.
             GridViewDefault.Columns.Clear()
-            Formulario.CrearColumnna(GridViewDefault, "SELECCIONADA", "S.", 45, 2)
-            Formulario.CrearColumnna(GridViewDefault, "CODIGO", "Código empresa", 90, 1)
-            Formulario.CrearColumnna(GridViewDefault, "NOMBRE", "Nombre empresa", 300, 1)
-            Formulario.CrearColumnna(GridViewDefault, "NIF", "N.I.F.", 90, 1)
-            Formulario.CrearColumnna(GridViewDefault, "LABORAL", "Laboral", 60, 1)
-            Formulario.CrearColumnna(GridViewDefault, "INACTIVALABORAL", "Inactiva laboral", 100, 1)
-            Formulario.CrearColumnna(GridViewDefault, "AUTONOMOS", "Estimaciones", 80, 1)
-            Formulario.CrearColumnna(GridViewDefault, "CONTABILIDAD", "Contabilidad", 90, 1)
-            Formulario.CrearColumnna(GridViewDefault, "FACTURAS", "Facturación", 90, 1)
-            Formulario.CrearColumnna(GridViewDefault, "INACTIVA", "Inactiva fiscal/contabilidad", 150, 1)
-            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_UPLOAD", "Enviado", 100, 2)
-            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_RESTORE", "Recibido", 100, 2)
-            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_EXPORT", "Procesado", 100, 2)
-            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_IMPORT", "Importado", 100, 2)
+            Formulario.CrearColumnna(GridViewDefault, "SELECCIONADA", "S.", 45, DevExpress.Utils.HorzAlignment.Center)
+            Formulario.CrearColumnna(GridViewDefault, "CODIGO", "Código empresa", 90, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "NOMBRE", "Nombre empresa", 300, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "NIF", "N.I.F.", 90, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "LABORAL", "Laboral", 60, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "INACTIVALABORAL", "Inactiva laboral", 100, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "AUTONOMOS", "Estimaciones", 80, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "CONTABILIDAD", "Contabilidad", 90, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "FACTURAS", "Facturación", 90, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "INACTIVA", "Inactiva fiscal/contabilidad", 150, DevExpress.Utils.HorzAlignment.Near)
+            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_UPLOAD", "Enviado", 100, DevExpress.Utils.HorzAlignment.Center)
+            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_RESTORE", "Recibido", 100, DevExpress.Utils.HorzAlignment.Center)
+            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_EXPORT", "Procesado", 100, DevExpress.Utils.HorzAlignment.Center)
+            Formulario.CrearColumnna(GridViewDefault, "ACTUAL_IMPORT", "Importado", 100, DevExpress.Utils.HorzAlignment.Center)
 
             GridViewDefault.Columns("SELECCIONADA").ColumnEdit = Me.RepositoryItemCheckEditSeleccion
             GridViewDefault.OptionsBehavior.Editable = True
-            ' Companies can be checked only while the transfer is in state 1.
-            GridViewDefault.Columns("SELECCIONADA").OptionsColumn.AllowEdit = drTraspaso.State = 1
+            ' Companies can be checked only while the transfer is Pending.
+            GridViewDefault.Columns("SELECCIONADA").OptionsColumn.AllowEdit = drTraspaso.State = MigrationState.Pending
             GridViewDefault.Columns("CODIGO").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("NOMBRE").OptionsColumn.AllowEdit = False
             GridViewDefault.Columns("NIF").OptionsColumn.AllowEdit = False
@@ -156,9 +156,9 @@ Public Class frmGesClubConsultas
             GridViewDefault.Columns("ACTUAL_RESTORE").Visible = False
             GridViewDefault.Columns("ACTUAL_UPLOAD").Visible = False
 
-            ' From state 2 on, the running transfer is resumed instead of waiting for the transfer
+            ' From Uploading on, the running transfer is resumed instead of waiting for the transfer
             ' button.
-            If drTraspaso.State >= 2 Then
+            If drTraspaso.State >= MigrationState.Uploading Then
                 app.ContinuarProceso(drTraspaso, Not fromWizard)
             End If
 
@@ -167,9 +167,9 @@ Public Class frmGesClubConsultas
                 ' among the listed companies.
                 .DataSource = Me.BindingSource1.DataSource
                 .Columns.Clear()
-                CrearColumnna(RepositoryItemLookUpEdit1, "CODIGO", "Código empresa", 90, 1)
-                CrearColumnna(RepositoryItemLookUpEdit1, "NOMBRE", "Nombre empresa", 300, 1)
-                CrearColumnna(RepositoryItemLookUpEdit1, "NIF", "N.I.F.", 90, 1)
+                CrearColumnna(RepositoryItemLookUpEdit1, "CODIGO", "Código empresa", 90, DevExpress.Utils.HorzAlignment.Near)
+                CrearColumnna(RepositoryItemLookUpEdit1, "NOMBRE", "Nombre empresa", 300, DevExpress.Utils.HorzAlignment.Near)
+                CrearColumnna(RepositoryItemLookUpEdit1, "NIF", "N.I.F.", 90, DevExpress.Utils.HorzAlignment.Near)
                 .DisplayMember = "CODIGO"
                 .ValueMember = "CODIGO"
 
@@ -235,8 +235,8 @@ Public Class frmGesClubConsultas
     Private Sub CargarVistas()
         Try
 
-            ' A transfer already in state 4 shows the end message as soon as the form loads.
-            If drTraspaso.State = 4 Then
+            ' A transfer already Completed shows the end message as soon as the form loads.
+            If drTraspaso.State = MigrationState.Completed Then
                 TraspasoFinalizado(app, EventArgs.Empty)
 
             End If
@@ -311,20 +311,20 @@ Public Class frmGesClubConsultas
         SetProgreso(app.GetStatus(drTraspaso))
         TimerProgreso.Start()
 
-        ' Runs only while the transfer is not in state 4 and has at least one CDA database row.
+        ' Runs only while the transfer is not Completed and has at least one CDA database row.
         ' The And evaluates both sides.
-        If Not drTraspaso.State = 4 And drTraspaso.GetDatabasesCDARows.Count > 0 Then
-            ' Waits until every CDA database is in state 4 and no image row is left in state 1.
-            Dim bDBCDAProcesados As Boolean = drTraspaso.GetDatabasesCDARows.Where(Function(x) x.State = 4).Count = drTraspaso.GetDatabasesCDARows.Count
-            Dim bImagesProcesados As Boolean = drTraspaso.GetImagesRows.Where(Function(x) x.State = 1).Count = 0
+        If Not drTraspaso.State = MigrationState.Completed And drTraspaso.GetDatabasesCDARows.Count > 0 Then
+            ' Waits until every CDA database is in RestoreDB and no image is left Pending.
+            Dim bDBCDAProcesados As Boolean = drTraspaso.GetDatabasesCDARows.Where(Function(x) x.State = DatabaseState.RestoreDB).Count = drTraspaso.GetDatabasesCDARows.Count
+            Dim bImagesProcesados As Boolean = drTraspaso.GetImagesRows.Where(Function(x) x.State = ImageState.Pending).Count = 0
             If bDBCDAProcesados And bImagesProcesados Then
 
-                Dim bEjerciciosExportados As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Where(Function(x) x.State = 5).Count > 0
-                Dim bEjerciciosExportadosTodos As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Where(Function(x) x.State = 5).Count = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Count
-                Dim bNominasExportadas As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Payrolls.Where(Function(x) x.State = 4 Or x.State = 5 Or x.State = 6).Count = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Payrolls.Count
-                Dim bEmpresaImportada As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Companies.Where(Function(x) x.State = 3).Count > 0
+                Dim bEjerciciosExportados As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Where(Function(x) x.State = MigrationDataSet.FiscalYearsDataTable.ESTADO.EXPORTADO_EJERCICIO).Count > 0
+                Dim bEjerciciosExportadosTodos As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Where(Function(x) x.State = MigrationDataSet.FiscalYearsDataTable.ESTADO.EXPORTADO_EJERCICIO).Count = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).FiscalYears.Count
+                Dim bNominasExportadas As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Payrolls.Where(Function(x) x.State = MigrationDataSet.PayrollsDataTable.ESTADO.EXPORTADO_XML Or x.State = MigrationDataSet.PayrollsDataTable.ESTADO.GENERADO_PDF Or x.State = MigrationDataSet.PayrollsDataTable.ESTADO.EXPORTADAS).Count = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Payrolls.Count
+                Dim bEmpresaImportada As Boolean = CType(Me.drTraspaso.Table.DataSet, MigrationDataSet).Companies.Where(Function(x) x.State = MigrationDataSet.CompaniesDataTable.ESTADO.EMPRESA_IMPORTADA).Count > 0
 
-                ' No fiscal year in state 5 yet shows the export message.
+                ' No fiscal year exported yet shows the export message.
                 If Not bEjerciciosExportados Then
                     If waitForm Is Nothing Then
                         waitForm = New WaitForm
@@ -404,11 +404,11 @@ Public Class frmGesClubConsultas
     End Function
 
     Friend Async Sub frmGesClubConsultas_FormClosing(sender As Object, e As FormClosingEventArgs)
-        ' The warning appears only while CDA databases or images remain in state 1. Answering No
+        ' The warning appears only while CDA databases or images remain pending. Answering No
         ' keeps the form open; any other answer pauses the transfer before closing.
-        Dim bBaseDatosPendientes As Boolean = drTraspaso.GetDatabasesCDARows.Where(Function(x) x.State = 1).Count > 0
+        Dim bBaseDatosPendientes As Boolean = drTraspaso.GetDatabasesCDARows.Where(Function(x) x.State = DatabaseState.PendingBackup).Count > 0
 
-        If bBaseDatosPendientes Or drTraspaso.GetImagesRows.Where(Function(x) x.State = 1).Count > 0 Then
+        If bBaseDatosPendientes Or drTraspaso.GetImagesRows.Where(Function(x) x.State = ImageState.Pending).Count > 0 Then
             Using frm As New frmAvisoCierre
                 If frm.ShowDialog(Me) = DialogResult.No Then
                     e.Cancel = True
